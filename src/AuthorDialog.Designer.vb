@@ -1,0 +1,65 @@
+Partial Class AuthorDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+    Friend WithEvents ColorDialog As System.Windows.Forms.ColorDialog
+    Friend WithEvents ImageList As System.Windows.Forms.ImageList
+    Friend WithEvents TabControl As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents checkHideCorrectAnswer As System.Windows.Forms.CheckBox
+    Friend WithEvents radioCorrect10 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioCorrect9 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioCorrect8 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioCorrect7 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioCorrect6 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioCorrect5 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioCorrect4 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioCorrect3 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioCorrect2 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioCorrect1 As System.Windows.Forms.RadioButton
+    Friend WithEvents buttonColor10 As System.Windows.Forms.Button
+    Friend WithEvents buttonColor9 As System.Windows.Forms.Button
+    Friend WithEvents buttonColor8 As System.Windows.Forms.Button
+    Friend WithEvents buttonColor7 As System.Windows.Forms.Button
+    Friend WithEvents buttonColor6 As System.Windows.Forms.Button
+    Friend WithEvents buttonColor5 As System.Windows.Forms.Button
+    Friend WithEvents buttonColor4 As System.Windows.Forms.Button
+    Friend WithEvents buttonColor3 As System.Windows.Forms.Button
+    Friend WithEvents buttonColor2 As System.Windows.Forms.Button
+    Friend WithEvents buttonColor1 As System.Windows.Forms.Button
+    Friend WithEvents checkCorrectAnswer As System.Windows.Forms.CheckBox
+    Friend WithEvents txtAnswer10 As System.Windows.Forms.TextBox
+    Friend WithEvents txtAnswer9 As System.Windows.Forms.TextBox
+    Friend WithEvents txtAnswer8 As System.Windows.Forms.TextBox
+    Friend WithEvents txtAnswer7 As System.Windows.Forms.TextBox
+    Friend WithEvents txtAnswer6 As System.Windows.Forms.TextBox
+    Friend WithEvents txtAnswer5 As System.Windows.Forms.TextBox
+    Friend WithEvents txtAnswer4 As System.Windows.Forms.TextBox
+    Friend WithEvents txtAnswer3 As System.Windows.Forms.TextBox
+    Friend WithEvents txtAnswer2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtAnswer1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents lblCorrect As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents checkGroupAssignment As System.Windows.Forms.CheckBox
+    Friend WithEvents lblWeighting As System.Windows.Forms.Label
+    Friend WithEvents txtQuestionWeight As System.Windows.Forms.TextBox
+    Friend WithEvents comboAnswers As System.Windows.Forms.ComboBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents txtQuestion As System.Windows.Forms.TextBox
+
+End Class
