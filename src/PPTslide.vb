@@ -322,11 +322,11 @@ Public Class PPTslide
             ' Shape is assigned only when one is found; otherwise the caller's reference is left
             ' unchanged.
             While ShapeIndex <= ShapeCollection.Count And Not ShapeFound 'Loop through shape collection until shape...
-                If (Left(ShapeCollection.Item(ShapeIndex).AlternativeText, 38) = "Used by Brinofen.Nu - DO NOT CHANGE!") Then 'has been found, listed by alt-text.
+                If (Left(ShapeCollection.Item(ShapeIndex).AlternativeText, 36) = "Used by Brinofen.Nu - DO NOT CHANGE!") Then 'has been found, listed by alt-text.
                     Shape = ShapeCollection.Item(ShapeIndex) 'If found, we want to pass a reference of the shape to the calling pocedure...
                     ShapeFound = True
                     ShapeString = ShapeCollection.Item(ShapeIndex).AlternativeText
-                    ShapeString = Right(ShapeString, ShapeString.Length - 39) 'NOTE: Magic number...
+                    ShapeString = Right(ShapeString, ShapeString.Length - 37) 'NOTE: Magic number...
                     ' The payload is XOR-decrypted with the same key CreateTagString uses, then
                     ' split on semicolons. Question and answer text hold no semicolons because
                     ' ParseQuestionSlide turns them into colons.
