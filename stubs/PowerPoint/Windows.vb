@@ -21,6 +21,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
                     Using Picture As Image = Image.FromStream(New MemoryStream(Item.Picture))
                         G.DrawImage(Picture, Box)
                     End Using
+                    G.DrawRectangle(Pens.Silver, Box.X, Box.Y, Box.Width, Box.Height)
                 End If
                 If Item.HasTable Then
                     For Row As Integer = 0 To Item.Rows.Count - 1
@@ -66,7 +67,8 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Text = "Slide Show - " & Window.Presentation.Name
             BackColor = Color.Black
             FormBorderStyle = FormBorderStyle.None
-            WindowState = FormWindowState.Maximized
+            StartPosition = FormStartPosition.Manual
+            Bounds = Screen.PrimaryScreen.Bounds
             DoubleBuffered = True
             KeyPreview = True
         End Sub
@@ -117,7 +119,10 @@ Namespace Microsoft.Office.Interop.PowerPoint
                     Strip.Items.Add(New ToolStripLabel(Bar.Name & ":"))
                     For ButtonIndex As Integer = 1 To Bar.Controls.Count
                         Dim Button As CommandBarButton = Bar.Controls.Item(ButtonIndex)
-                        Strip.Items.Add(Button.Caption, Nothing, Sub() Button.Execute())
+                        Strip.Items.Add(Button.Caption, Nothing, Sub()
+                                                                  Button.Execute()
+                                                                  ShowSlides(Me, EventArgs.Empty)
+                                                              End Sub)
                     Next
                     Controls.Add(Strip)
                 End If

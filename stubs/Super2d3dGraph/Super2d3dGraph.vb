@@ -393,6 +393,7 @@ Namespace Super2d3dGraphLibrary
                 If Colors.Count = 1 Then Colors.Add(Colors(0))
                 Bars.Bar.Fill = New Fill(Colors.ToArray())
                 Bars.Bar.Fill.Type = FillType.GradientByZ
+                Bars.Bar.Fill.SecondaryValueGradientColor = Color.Empty
                 Bars.Bar.Fill.RangeMin = 0
                 Bars.Bar.Fill.RangeMax = Math.Max(1, Colors.Count - 1)
             Next
