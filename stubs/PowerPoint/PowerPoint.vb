@@ -338,7 +338,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Sub
 
         Public Function AddPicture(ByVal FileName As String, ByVal LinkToFile As Boolean, ByVal SaveWithDocument As Boolean, ByVal Left As Single, ByVal Top As Single) As Shape
-            Dim Bytes As Byte() = File.ReadAllBytes(FileName)
+            Dim Bytes As Byte() = PictureBytes(FileName)
             Using Picture As Image = Image.FromStream(New MemoryStream(Bytes))
                 Return AddPictureShape(Bytes, Left, Top, Picture.Width, Picture.Height)
             End Using
@@ -569,12 +569,25 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Sub
 
         ''' <summary>
-        ''' The picture's bytes are copied into the shape, so the file may be overwritten later.
+        ''' The picture is copied into the shape, so the file may be overwritten later.
         ''' </summary>
         Public Sub UserPicture(ByVal PictureFile As String)
-            Owner.Picture = File.ReadAllBytes(PictureFile)
+            Owner.Picture = PictureBytes(PictureFile)
         End Sub
     End Class
+
+    Friend Module Pictures
+        ''' <summary>
+        ''' Read as GDI+ wrote it, so that a path the add-in writes with backslashes is found under
+        ''' Mono too.
+        ''' </summary>
+        Function PictureBytes(ByVal PictureFile As String) As Byte()
+            Using Picture As New Bitmap(PictureFile), Stream As New MemoryStream
+                Picture.Save(Stream, Imaging.ImageFormat.Png)
+                Return Stream.ToArray()
+            End Using
+        End Function
+    End Module
 
     ''' <summary>
     ''' Object is what the add-in reaches late bound: Object.Application.DataSheet and
