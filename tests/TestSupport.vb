@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports System.Linq
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -38,6 +39,26 @@ Module TestSupport
     ''' </summary>
     Sub Click(ByVal Target As Object)
         Target.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Picks FileName in the next file dialog, as a person would: it types the name into the
+    ''' dialog's file name box (the box beside its Open button) and clicks Open.
+    ''' </summary>
+    Sub AnswerFileDialog(ByVal FileName As String)
+        Dim Timer As New Timer With {.Interval = 300}
+        AddHandler Timer.Tick, Sub()
+                                   For Each Dialog As Form In Application.OpenForms
+                                       Dim Open As Control = Dialog.Controls.Cast(Of Control).FirstOrDefault(Function(C) TypeOf C Is Button AndAlso C.Text = "Open")
+                                       If Open IsNot Nothing Then
+                                           Timer.Stop()
+                                           Dialog.Controls.Cast(Of Control).First(Function(C) C.GetType() Is GetType(ComboBox) AndAlso C.Top = Open.Top).Text = FileName
+                                           Click(Open)
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        Timer.Start()
     End Sub
 
     Function ShapeText(ByVal Slide As PowerPoint.Slide, ByVal Index As Integer) As String
