@@ -329,13 +329,24 @@ Namespace Microsoft.Office.Interop.PowerPoint
         ''' The clipboard's picture becomes a new picture shape at its own size.
         ''' </summary>
         Public Sub Paste()
-            Dim Picture As Image = Clipboard.GetImage()
+            Dim Picture As Image = If(Clipboard.GetImage(), MonoClipboardImage())
             If Picture Is Nothing Then Throw New InvalidOperationException("The clipboard holds no picture.")
             Using Stream As New MemoryStream
                 Picture.Save(Stream, Imaging.ImageFormat.Png)
                 AddPictureShape(Stream.ToArray(), 0, 0, Picture.Width, Picture.Height)
             End Using
         End Sub
+
+        ''' <summary>
+        ''' Mono's X11 clipboard does not give back a picture that this process put there, but keeps
+        ''' it in XplatUIX11.Clipboard.image_source; elsewhere this finds nothing.
+        ''' </summary>
+        Private Shared Function MonoClipboardImage() As Image
+            Dim X11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+            If X11 Is Nothing Then Return Nothing
+            Dim Data As Object = X11.GetField("Clipboard", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetValue(Nothing)
+            Return CType(Data.GetType().GetField("image_source", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance).GetValue(Data), Image)
+        End Function
 
         Public Function AddPicture(ByVal FileName As String, ByVal LinkToFile As Boolean, ByVal SaveWithDocument As Boolean, ByVal Left As Single, ByVal Top As Single) As Shape
             Dim Bytes As Byte() = PictureBytes(FileName)

@@ -132,6 +132,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
             AddHandler SlideView.Paint, Sub(sender, e) SlideRenderer.Draw(e.Graphics, App.ActiveWindow.View.Slide, SlideView.ClientRectangle)
             AddHandler Activated, AddressOf ShowSlides
             AddHandler Shown, AddressOf ShowSlides
+            AddHandler SlideList.MouseEnter, AddressOf ShowSlides
         End Sub
 
         ''' <summary>
