@@ -139,5 +139,6 @@ Public Class VotingTests
         Assert.Equal("1", Voting.TildeCode2Value("~NANS3GROUP1(300)"))
         Assert.Equal("7", Voting.TildeCode2Value("~SANS1"))
         Assert.Equal("Syntax Error", Voting.TildeCode2Value("~TAN"))
+        Assert.Equal(100, Voting.RiskGraph("~RISKGRAPH(300 310)", 100, 100).Width)
     End Sub
 End Class
