@@ -1,6 +1,5 @@
 Imports System.IO
 Imports NPOI.HSSF.UserModel
-Imports System.Linq
 
 Public Class ReportTests
 

@@ -9,14 +9,11 @@ Imports Microsoft.Office.Core
 Namespace Microsoft.Office.Interop.PowerPoint
 
     Public Enum PpSlideLayout
-        ppLayoutTitle = 1
-        ppLayoutText = 2
         ppLayoutBlank = 12
     End Enum
 
     Public Enum PpBulletType
         ppBulletNone = 0
-        ppBulletUnnumbered = 1
         ppBulletNumbered = 2
     End Enum
 
