@@ -1,14 +1,8 @@
 Public Class AuthorDialogTests
 
-    Private Shared Function TaggedQuestion() As PPTslide
-        Dim Addin As AddinModule = LoadAddin("Show.xml")
-        Assert.True(Addin.PPT.AssessTag(Addin.PowerPointApp.ActivePresentation.Slides.Item(1), Nothing))
-        Return Addin.PPT
-    End Function
-
     <Fact>
     Public Sub OKOnUnchangedDialogGivesTheSameTag()
-        Dim PPT As PPTslide = TaggedQuestion()
+        Dim PPT As PPTslide = LoadTaggedQuestion().PPT
         Dim Before As String = PPT.CreateTagString()
         Dim Author As New AuthorDialog(PPT)
         Click(Author.OK_Button)
@@ -18,7 +12,7 @@ Public Class AuthorDialogTests
 
     <Fact>
     Public Sub OKWritesWhatTheControlsSet()
-        Dim PPT As PPTslide = TaggedQuestion()
+        Dim PPT As PPTslide = LoadTaggedQuestion().PPT
         Dim Author As New AuthorDialog(PPT)
         Author.comboAnswers.SelectedIndex = 2
         Author.checkCorrectAnswer.Checked = True
@@ -42,7 +36,7 @@ Public Class AuthorDialogTests
 
     <Fact>
     Public Sub EmptyWeightIsRefusedAndCancelChangesNothing()
-        Dim PPT As PPTslide = TaggedQuestion()
+        Dim PPT As PPTslide = LoadTaggedQuestion().PPT
         Dim Before As String = PPT.CreateTagString()
         Dim Author As New AuthorDialog(PPT)
         Author.txtQuestion.Text = "Changed?"

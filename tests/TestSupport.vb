@@ -20,16 +20,24 @@ Module TestSupport
     End Function
 
     ''' <summary>
-    ''' A vote on the tagged question of Show.xml (4 answers, answer 2 correct, weight 1), opened
-    ''' by InitVote after Setup has changed the settings read from the tag.
+    ''' The add-in on Show.xml, its PPTslide read from the tag of slide 1 (4 answers, answer 2
+    ''' correct, weight 1).
+    ''' </summary>
+    Function LoadTaggedQuestion() As AddinModule
+        Dim Addin As AddinModule = LoadAddin("Show.xml")
+        Assert.True(Addin.PPT.AssessTag(Addin.PowerPointApp.ActivePresentation.Slides.Item(1), Nothing))
+        Return Addin
+    End Function
+
+    ''' <summary>
+    ''' A vote on the tagged question of Show.xml, opened by InitVote after Setup has changed the
+    ''' settings read from the tag.
     ''' </summary>
     Function StartVote(Optional ByVal Setup As Action(Of PPTslide) = Nothing) As AddinModule
-        Dim Addin As AddinModule = LoadAddin("Show.xml")
-        Dim Slide As PowerPoint.Slide = Addin.PowerPointApp.ActivePresentation.Slides.Item(1)
+        Dim Addin As AddinModule = LoadTaggedQuestion()
         Dim QuestionID As Integer
-        Assert.True(Addin.PPT.AssessTag(Slide, Nothing))
         If Setup IsNot Nothing Then Setup(Addin.PPT)
-        Addin.VotingResults.InitVote(Addin.PowerPointApp.ActivePresentation.Name, Slide.SlideID, QuestionID)
+        Addin.VotingResults.InitVote(Addin.PowerPointApp.ActivePresentation.Name, Addin.PPT.SlideID, QuestionID)
         Return Addin
     End Function
 
