@@ -197,7 +197,7 @@ Partial Friend Class AuthorDialog
     Private Sub checkCorrectAnswer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles checkCorrectAnswer.CheckedChanged
         For i As Integer = 0 To 9
             CorrectRadios(i).Visible = checkCorrectAnswer.Checked And i < comboAnswers.SelectedIndex + 2
-            CorrectRadios(i).Enabled = CorrectRadios(i).Visible
+            CorrectRadios(i).Enabled = checkCorrectAnswer.Checked And i < comboAnswers.SelectedIndex + 2
         Next
         lblCorrect.Visible = checkCorrectAnswer.Checked
         checkHideCorrectAnswer.Enabled = checkCorrectAnswer.Checked

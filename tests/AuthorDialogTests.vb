@@ -16,6 +16,7 @@ Public Class AuthorDialogTests
         Dim Author As New AuthorDialog(PPT)
         Author.comboAnswers.SelectedIndex = 2
         Author.checkCorrectAnswer.Checked = True
+        Assert.True(Author.radioCorrect3.Enabled)
         Author.radioCorrect3.Checked = True
         Author.CheckDelayStart.Checked = True
         Author.textDelayTime.Text = "5"
