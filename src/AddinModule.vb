@@ -29,6 +29,8 @@ Public Class AddinModule
         pPowerPointApp = iPowerPointApp
         PPT = New PPTslide()
         VotingResults = New VotingResults(PPT, Me)
+        ' Mono's ShowDialog leaves a form that was shown modelessly before disabled for its modal loop.
+        AddHandler VotingResults.VisibleChanged, Sub() VotingResults.Enabled = True
         Dim CommandBar As Office.CommandBar = PowerPointApp.CommandBars.Add("Brinofen")
         AuthorButton = AddButton(CommandBar, "Author question...")
         ConnectButton = AddButton(CommandBar, "Connect system...")

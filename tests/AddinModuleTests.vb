@@ -59,9 +59,15 @@ Public Class AddinModuleTests
     Public Sub QuickPollPollsTheSlideInView()
         Dim Addin As AddinModule = LoadAddin("Question.xml")
         Dim Voting As VotingResults = Addin.VotingResults
+        ' A vote shows the voting window first, as a slide show does; it takes no answer.
+        Dim QuestionID As Integer
+        Voting.InitVote("Earlier show", 1, QuestionID)
+        Voting.FinalizeVote()
+        Dim EnabledInPoll As Boolean
         Dim Timer As New Timer With {.Interval = 300}
         AddHandler Timer.Tick, Sub()
                                    Timer.Stop()
+                                   EnabledInPoll = Voting.Enabled
                                    Voting.Insert(7, 3, 1.0, Voting.CurrentQuestion)
                                    Voting.FinalizeVote()
                                End Sub
@@ -72,6 +78,7 @@ Public Class AddinModuleTests
         Assert.Equal(3, Voting.KeypadQuestion(0).MaxKey)
         Assert.Equal("Blue: dark", Voting.KeypadQuestion(0).AlternativeAnswers(3))
         Assert.Equal(1, Voting.KeypadQuestion(0).NA(3))
+        Assert.True(EnabledInPoll)
     End Sub
 
     <Fact>

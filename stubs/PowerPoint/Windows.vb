@@ -121,6 +121,8 @@ Namespace Microsoft.Office.Interop.PowerPoint
                         Dim Button As CommandBarButton = Bar.Controls.Item(ButtonIndex)
                         Strip.Items.Add(Button.Caption, Nothing, Sub()
                                                                   Button.Execute()
+                                                                  ' Mono's modal loop, when ended by Hide, does not enable the windows it disabled.
+                                                                  Enabled = True
                                                                   ShowSlides(Me, EventArgs.Empty)
                                                               End Sub)
                     Next
