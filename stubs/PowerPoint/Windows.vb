@@ -69,6 +69,9 @@ Namespace Microsoft.Office.Interop.PowerPoint
             FormBorderStyle = FormBorderStyle.None
             StartPosition = FormStartPosition.Manual
             Bounds = Screen.PrimaryScreen.Bounds
+            ' Maximized too: openbox keeps a focused borderless window of the screen's size above
+            ' topmost windows such as the add-in's voting window, as PowerPoint's show does not.
+            WindowState = FormWindowState.Maximized
             DoubleBuffered = True
             KeyPreview = True
         End Sub
