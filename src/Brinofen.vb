@@ -213,6 +213,7 @@ Public Class ExcelReport
 
             'OLD EXCEL REPORT HERE FOR CONVERSION USE
             'Not nescessary, but used in case of failure to write data 
+            Dim SWO As System.IO.StreamWriter = Nothing
             Try
                 VotingObj.Cursor = Cursors.WaitCursor
 
@@ -220,7 +221,7 @@ Public Class ExcelReport
                 If Filename.LastIndexOf(".") > 0 Then
                     Filename = Filename.Substring(0, Filename.LastIndexOf("."))
                 End If
-                Dim SWO As New System.IO.StreamWriter(Filename & ".csv", False)
+                SWO = New System.IO.StreamWriter(Filename & ".csv", False)
 
                 'CREATE SUMMARY STATISTICS HEADER FOR TABLE OF ANSWERS
                 Dim i, k As Integer 'counter variables
@@ -284,6 +285,8 @@ Public Class ExcelReport
                         Next k
                         Average = temp / VotingObj.KeypadQuestion(i).NR
                         s = s & Format(Average, "0.00") & vbTab & vbTab
+                    Else
+                        s = s & vbTab & vbTab
                     End If
                 Next i
                 SWO.WriteLine(s.Substring(0, s.Length - 2))
@@ -304,6 +307,8 @@ Public Class ExcelReport
                             temp = temp + (Average - k) * (Average - k) * VotingObj.KeypadQuestion(i).NA(k)
                         Next k
                         s = s & Format(Math.Sqrt(temp / (VotingObj.KeypadQuestion(i).NR - 1)), "0.00") & vbTab & vbTab
+                    Else
+                        s = s & vbTab & vbTab
                     End If
                 Next i
                 SWO.WriteLine(s.Substring(0, s.Length - 2))
@@ -361,12 +366,14 @@ Public Class ExcelReport
                 MsgBox("Failed to create Excel file. Instead, data was saved in " & Filename & ".csv. Data in csv-files can be imported to Excel.", vbInformation, "Information")
                 VotingObj.IsSaved = True
             Catch
+                If SWO IsNot Nothing Then SWO.Close()
                 MsgBox("Error occured while writing to the file.", vbExclamation, "Error")
             End Try
 
         End Try
         System.Windows.Forms.Cursor.Current = OldCursor
         System.Windows.Forms.Cursor.Show()
+        VotingObj.Cursor = Cursors.Default
     End Sub
 
 End Class

@@ -69,11 +69,11 @@ Public Class ConnectDialog
                     My.Settings.PortName = ComPortComboBox.Items(i)
                     ' Every port is probed at 19200, the first entry of ConnectionSpeedComboBox.
                     My.Settings.BaudRate = 19200
-                    ' A slot is kept only when its port is voting. Otherwise the next port writes
-                    ' over the same slot.
-                    Brinofen(port) = New HITTsystem
-                    Brinofen(port).StartVote()
-                    If Brinofen(port).IsVoting Then
+                    ' Each port keeps the slot of its index in the combo box and the port list;
+                    ' port counts the ports that are voting.
+                    Brinofen(i) = New HITTsystem
+                    Brinofen(i).StartVote()
+                    If Brinofen(i).IsVoting Then
                         ' 19200 / 1000 formatted as "0.0" gives "19.2 Kbps".
                         ListCOMports.Items.Add(My.Settings.PortName & " " & Format(My.Settings.BaudRate / 1000, "0.0") & " Kbps: Available")
                         port += 1
@@ -140,11 +140,11 @@ Public Class ConnectDialog
         ' Release the voting system
         If Not IsNothing(Brinofen) Then StopAllPorts()
 
-        ' Update the stored settings
-        My.Settings.Save()
-
         ' Return to previous settings
         My.Settings.SupressMissingSystemWarning() = saveSupressMissingSystemWarning
+
+        ' Update the stored settings
+        My.Settings.Save()
 
         Me.DialogResult = DialogResult.OK
         Me.Close()

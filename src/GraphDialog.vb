@@ -370,6 +370,7 @@ Public Class GraphDialog
 
         Try
             If PresentationMode = True Then
+                VotingResults.IsDisplayingGraph = False
                 ' The chart goes through the clipboard. On a blank-layout slide, the pasted
                 ' picture is the only shape, so Shapes.Item(1) is that picture. It is then
                 ' stretched to the slide master's size.
@@ -384,7 +385,6 @@ Public Class GraphDialog
                     Addin.PowerPointApp.ActivePresentation.Slides.Item(i).Shapes.Item(1).Height = Addin.PowerPointApp.ActivePresentation.SlideMaster.Height
                     Addin.PowerPointApp.ActivePresentation.Slides.Item(i).Shapes.Item(1).Width = Addin.PowerPointApp.ActivePresentation.SlideMaster.Width
                 End If
-                VotingResults.IsDisplayingGraph = False
             End If
         Catch ex As Exception
         End Try
@@ -459,7 +459,7 @@ Public Class GraphDialog
                 tmpWidth = w
                 tmpHeight = 0.75 * w
             End If
-            Left = (Me.Width - Super2d3dGraph.Width - 8) / 2
+            Left = (Me.Width - tmpWidth - 8) / 2
 
             Super2d3dGraph.AutoRefresh = False
 
@@ -556,6 +556,7 @@ Public Class GraphDialog
             Dim GraphOptions As New GraphOptionsDialog(VotingResults, Me)
             GraphOptions.TopMost = True
             GraphOptions.ShowDialog()
+            GraphOptions.Dispose()
             GraphOptions = Nothing
         Catch
         End Try
@@ -650,7 +651,7 @@ Public Class GraphDialog
                     ' middle is then cut into full-length lines, and the remainder starts the next
                     ' line.
                     If w.Length > LineLength Then
-                        s = w.Substring(0, LineLength - sb.Length)
+                        s = w.Substring(0, Math.Max(LineLength - sb.Length, 0))
                         sb.Append(s)
                         splits.Add(sb.ToString())
                         sb = New Text.StringBuilder

@@ -33,6 +33,9 @@ Public Class GraphOptionsDialog
             End If
             comboChartType.SelectedIndex = Me.VotingResults.KeypadQuestion(Me.VotingResults.CurrentQuestion).ChartType
             RadioPlotAbsoluteValues.Checked = Me.VotingResults.KeypadQuestion(Me.VotingResults.CurrentQuestion).PlotAbsoluteValues
+            RadioPlotPercentageValues.Checked = Not Me.VotingResults.KeypadQuestion(Me.VotingResults.CurrentQuestion).PlotAbsoluteValues
+            CheckShowWeighted.Checked = Me.VotingResults.KeypadQuestion(Me.VotingResults.CurrentQuestion).ShowWeighted
+            CheckHideAnswer.Checked = Me.VotingResults.KeypadQuestion(Me.VotingResults.CurrentQuestion).HasCorrectAnswer And Me.VotingResults.KeypadQuestion(Me.VotingResults.CurrentQuestion).HideAnswer
             ' The flag must be cleared before RedrawChart, which does nothing while it is set.
             SupressRedraw = False
             ' One redraw brings the chart back to the original settings before the dialog closes.
@@ -118,7 +121,7 @@ Public Class GraphOptionsDialog
                 ' answer. Otherwise the box is cleared.
                 If Me.VotingResults.KeypadQuestion(ComboQuestion.SelectedIndex).HasCorrectAnswer Then
                     CheckHideAnswer.Enabled = True
-                    CheckHideAnswer.Checked = Me.VotingResults.KeypadQuestion(Me.VotingResults.CurrentQuestion).HideAnswer
+                    CheckHideAnswer.Checked = Me.VotingResults.KeypadQuestion(ComboQuestion.SelectedIndex).HideAnswer
                 Else
                     CheckHideAnswer.Enabled = False
                     CheckHideAnswer.Checked = False

@@ -87,10 +87,10 @@ Public Class HITTsystem
 
 
     ''' <summary>
-    ''' Raw serial bytes waiting to be decoded. They are filled by DataReceived and drained by
-    ''' Timer_Tick.
+    ''' Raw serial bytes waiting to be decoded. They are filled by DataReceived on the port's
+    ''' thread and drained by Timer_Tick, so the queue is synchronized.
     ''' </summary>
-    Private RawVotes As New Queue
+    Private RawVotes As Queue = Queue.Synchronized(New Queue)
 
     ''' <summary>
     ''' One decoded answer: keypad ID, key code and seconds since the vote started.
@@ -139,10 +139,9 @@ Public Class HITTsystem
                 Votes.Enqueue(Response)
             Else
                 'resync the bytes
-                While (RawVotes.Count > 9) And (ret <> HITTsystem.HITT_OK)
+                While (RawVotes.Count > 0) And (ret <> HITTsystem.HITT_OK)
                     ' Slide the window one byte, dropping the oldest, until a valid packet decodes
-                    ' or fewer than 10 raw bytes remain. If nothing decodes, the window's bytes
-                    ' are lost.
+                    ' or no raw bytes remain. If nothing decodes, the window's bytes are lost.
                     Bytes(0) = Bytes(1)
                     Bytes(1) = Bytes(2)
                     Bytes(2) = Bytes(3)
@@ -212,6 +211,8 @@ ende:
             If SerialPort.IsOpen Then
                 pIsvoting = False
                 Timer.Enabled = False
+                ' Bytes already queued are decoded into Votes before the port closes.
+                Timer_Tick(Me, EventArgs.Empty)
                 SerialPort.DiscardInBuffer()
                 SerialPort.DiscardOutBuffer()
                 SerialPort.Close()
@@ -228,7 +229,7 @@ ende:
         Dim easd As Integer
         ' On any read error the loop ends quietly, and bytes already read stay queued.
         On Error GoTo ende
-        For easd = 0 To SerialPort.BytesToRead
+        For easd = 1 To SerialPort.BytesToRead
             RawVotes.Enqueue(SerialPort.ReadByte)
         Next
 ende:

@@ -897,7 +897,7 @@ Public Class PPTslide
                         Else
                             'Assess text in the shape...
                             TempString = ShapeCollection.Item(ShapeIndex).TextFrame.TextRange.Text.Replace(Chr(11), " "c).Replace(Chr(10), " "c).Replace(Chr(13), " "c).Replace(";"c, ":"c).Trim
-                            If TempString.Substring(TempString.Length - 1, 1) = "?"c And Not QHeadFound Then
+                            If TempString <> "" AndAlso TempString.Substring(TempString.Length - 1, 1) = "?"c And Not QHeadFound Then
                                 'If a questionmark follows on the last line, a question has been asked... This is good
                                 'assumption for question head...
                                 pQuestion = TempString
@@ -934,7 +934,7 @@ Public Class PPTslide
                                 If ShapeCollection.Item(ShapeIndex).TextFrame.TextRange.Paragraphs(-1, -1).Count > 1 Then
                                     For PIndex As Integer = 1 To ShapeCollection.Item(ShapeIndex).TextFrame.TextRange.Paragraphs(-1, -1).Count
                                         TempString = ShapeCollection.Item(ShapeIndex).TextFrame.TextRange.Paragraphs(PIndex).Text.Replace(Chr(11), " "c).Replace(Chr(10), " "c).Replace(Chr(13), " "c).Replace(";"c, ":"c).Trim
-                                        If TempString <> "" Then 'Don't analyze if empty...
+                                        If TempString.Length > 1 Then 'Don't analyze if empty or a lone character such as a slide number...
                                             ' Asc > 48 excludes "0", so only labels 1 to 9 and 10
                                             ' count. The label and one following character are
                                             ' dropped: "3) Blue" becomes answer 3 with the text
@@ -966,7 +966,7 @@ Public Class PPTslide
                                 Else
                                     'Assess text in the shape...
                                     TempString = ShapeCollection.Item(ShapeIndex).TextFrame.TextRange.Text.Replace(Chr(11), " "c).Replace(Chr(10), " "c).Replace(Chr(13), " "c).Replace(";"c, ":"c).Trim
-                                    If TempString <> "" Then 'Don't analyze if empty...
+                                    If TempString.Length > 1 Then 'Don't analyze if empty or a lone character such as a slide number...
                                         If (Asc(TempString.Substring(0, 1)) > 48) And (Asc(TempString.Substring(0, 1)) <= 57) Then
                                             'Value between 1 and 9 includ. Numbered line... Assumed to be an answer beginning with a number...
                                             If TempString.Substring(0, 1) = "1" And TempString.Substring(1, 1) = "0" Then

@@ -150,10 +150,10 @@ Public Class VotingResults
 
                             If KeypadQuestion(Question).IndividualAnswers(Keypad(pos).AnswerPointer) = Key Then
                                 If KeypadQuestion(Question).UseTimeControlledWeights Then
-                                    ' Here the score is computed from the master keypad's response
-                                    ' time, not from each voter's own IndividualTime.
-                                    Keypad(pos).TotalScore = Keypad(pos).TotalScore + Score(Time)
-                                    KeypadQuestion(Question).IndividualScore(Keypad(pos).AnswerPointer) = Score(Time)
+                                    ' The score is computed from each voter's own IndividualTime,
+                                    ' the same time that is subtracted on a later change.
+                                    Keypad(pos).TotalScore = Keypad(pos).TotalScore + Score(KeypadQuestion(Question).IndividualTime(Keypad(pos).AnswerPointer))
+                                    KeypadQuestion(Question).IndividualScore(Keypad(pos).AnswerPointer) = Score(KeypadQuestion(Question).IndividualTime(Keypad(pos).AnswerPointer))
                                 Else
                                     Keypad(pos).TotalScore = Keypad(pos).TotalScore + KeypadQuestion(Question).Weight
                                     KeypadQuestion(Question).IndividualScore(Keypad(pos).AnswerPointer) = KeypadQuestion(Question).Weight
@@ -546,7 +546,7 @@ Public Class VotingResults
             Dim i As Integer
 
             For i = 0 To Brinofen.GetUpperBound(0)
-                Brinofen(i).StartVote()
+                If Brinofen(i) IsNot Nothing Then Brinofen(i).StartVote()
             Next
 
             MenuToolStripMenuItem.Image = ImageList.Images(0)
@@ -607,8 +607,10 @@ Public Class VotingResults
         Try
             Dim i As Integer
             For i = 0 To Brinofen.GetUpperBound(0)
-                If Brinofen(i).IsVoting Then Brinofen(i).StopVote()
+                If Brinofen(i) IsNot Nothing AndAlso Brinofen(i).IsVoting Then Brinofen(i).StopVote()
             Next
+            ' Votes the stations decoded while stopping are counted before the timer stops.
+            Timer_Tick(Me, EventArgs.Empty)
             Timer.Enabled = False
             IsVoting = False
             MenuToolStripMenuItem.Image = ImageList.Images(1)
@@ -672,13 +674,15 @@ Public Class VotingResults
 
                 End If
             Else
-                ' A vote with no responses is dropped by lowering the counts. Its slot is reused
-                ' by the next new question.
-                If CurrentQuestion > 0 Then
-                    CurrentQuestion -= 1
-                End If
-                If TotalQuestions > 0 Then
-                    TotalQuestions -= 1
+                ' A vote with no responses is dropped by lowering the counts, when it is the last
+                ' question. Its slot is reused by the next new question.
+                If CurrentQuestion = TotalQuestions - 1 Then
+                    If CurrentQuestion > 0 Then
+                        CurrentQuestion -= 1
+                    End If
+                    If TotalQuestions > 0 Then
+                        TotalQuestions -= 1
+                    End If
                 End If
             End If
         Catch
@@ -855,7 +859,7 @@ Public Class VotingResults
         Dim Response As HITTsystem.ResponseType
         Try
             For i As Integer = 0 To Brinofen.GetUpperBound(0)
-                While Brinofen(i).Votes.Count > 0
+                While Brinofen(i) IsNot Nothing AndAlso Brinofen(i).Votes.Count > 0
                     Response = Brinofen(i).Votes.Dequeue
                     Insert(Response.ID, Response.Key, Response.Time, CurrentQuestion)
                     ' The first response received stores that station's port and baud rate for the
@@ -997,7 +1001,7 @@ Public Class VotingResults
                     TempGroup(i).AverageScore = 0
                     TempGroup(i).AverageTime = 0
                     TempGroup(i).BestIndividualScore = 0
-                    TempGroup(i).BestIndividualTime = 0
+                    TempGroup(i).BestIndividualTime = 999999
                     TempGroup(i).N = 0
                 Next
             End If
@@ -1144,7 +1148,7 @@ Public Class VotingResults
             ' with as many votes as an earlier key goes after it.
             For i = KeypadQuestion(QuestionID).MinKey To KeypadQuestion(QuestionID).MaxKey
                 MiddlePointer = 1
-                While KeypadQuestion(QuestionID).NA(i) <= KeypadQuestion(QuestionID).NA(AnswerWinner(MiddlePointer))
+                While AnswerWinner(MiddlePointer) <> 0 AndAlso KeypadQuestion(QuestionID).NA(i) <= KeypadQuestion(QuestionID).NA(AnswerWinner(MiddlePointer))
                     MiddlePointer += 1
                 End While
                 For j = KeypadQuestion(QuestionID).MaxKey - 1 To MiddlePointer Step -1
@@ -1940,7 +1944,8 @@ Public Class VotingResults
                         ResultLineItems = Split(ResultLine, vbTab)
                         ' A line that fails to convert ends the load at that point with the error
                         ' message.
-                        Insert(CLng(ResultLineItems(0)), CInt(ResultLineItems(1)), CSng(ResultLineItems(2)), CurrentQuestion)
+                        ' A line with the keypad ID alone is a keypad that did not answer.
+                        If ResultLineItems(1) <> "" Then Insert(CLng(ResultLineItems(0)), CInt(ResultLineItems(1)), CSng(ResultLineItems(2)), CurrentQuestion)
                     End While
                     ResultLog.Dispose()
                 End If
@@ -2060,7 +2065,7 @@ Public Class VotingResults
                 i = TotalQuestions
                 ' A slide ID that is not found stays as given and is then used as a question
                 ' index.
-                While i >= 0 And Not Found
+                While i > 0 And Not Found
                     i = i - 1
                     Found = (KeypadQuestion(i).SlideID = SlideID1 And KeypadQuestion(i).PresentationName = Addin.PowerPointApp.ActivePresentation.Name)
                 End While
@@ -2071,7 +2076,7 @@ Public Class VotingResults
                 SlideID2 = CInt(Trim(GraphTypeText.Substring(4, GraphTypeText.Length - 4)))
                 Found = False
                 i = TotalQuestions
-                While i >= 0 And Not Found
+                While i > 0 And Not Found
                     i = i - 1
                     Found = (KeypadQuestion(i).SlideID = SlideID2 And KeypadQuestion(i).PresentationName = Addin.PowerPointApp.ActivePresentation.Name)
                 End While
@@ -2192,7 +2197,7 @@ Public Class VotingResults
                 End If
                 Found = False
                 i = TotalQuestions
-                While i >= 0 And Not Found
+                While i > 0 And Not Found
                     i = i - 1
                     Found = (KeypadQuestion(i).SlideID = Max And KeypadQuestion(i).PresentationName = Addin.PowerPointApp.ActivePresentation.Name)
                 End While
@@ -2200,7 +2205,7 @@ Public Class VotingResults
                 If SlideID <> -99 Then
                     Found = False
                     i = TotalQuestions
-                    While i >= 0 And Not Found
+                    While i > 0 And Not Found
                         i = i - 1
                         Found = (KeypadQuestion(i).SlideID = SlideID And KeypadQuestion(i).PresentationName = Addin.PowerPointApp.ActivePresentation.Name)
                     End While

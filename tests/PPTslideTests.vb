@@ -82,7 +82,7 @@ Public Class PPTslideTests
     <Fact>
     Public Sub ParseQuestionSlideFillsPlaceholdersWhenLettersHaveGaps()
         Dim Slide As New PowerPoint.Slide With {.SlideID = 501}
-        For Each Line As String In New String() {"Pick one?", "A) first", "B) second", "D) fourth"}
+        For Each Line As String In New String() {"Pick one?", "A) first", "B) second", "4", "D) fourth"}
             Dim Shape As New PowerPoint.Shape
             Shape.Paragraphs.Add(New PowerPoint.Paragraph With {.Text = Line})
             Slide.ShapeList.Add(Shape)

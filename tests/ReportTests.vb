@@ -39,6 +39,35 @@ Public Class ReportTests
 
         Addin.VotingResults.InitVote(Addin.VotingResults.KeypadQuestion(0).PresentationName, 310, 0)
         Assert.False(Graph.SetupGraph(1, -1, 0, False, False, False))
+
+        Graph.Size = New Size(1024, 768)
+        Assert.Equal(947, Graph.Super2d3dGraph.Width)
+        Assert.Equal(34, Graph.Super2d3dGraph.Left)
+        Assert.Equal(vbCrLf & "Absolutely " & vbCrLf & "photosynth" & vbCrLf & "esis ", Graph.WrapText("Absolutely photosynthesis", 10))
+    End Sub
+
+    <Fact>
+    Public Sub GraphOptionsFollowTheChosenQuestionAndCancelRestoresTheStoredOnes()
+        Dim Addin As AddinModule = VotedQuestion()
+        Dim Voting As VotingResults = Addin.VotingResults
+        Voting.InitVote(Voting.KeypadQuestion(0).PresentationName, 310, 0)
+        Voting.Insert(1, 3, 1, 1)
+        Voting.Insert(2, 3, 1, 1)
+        Voting.KeypadQuestion(1).HideAnswer = True
+        Voting.KeypadQuestion(1).PlotAbsoluteValues = False
+        Dim Graph As New GraphDialog(Addin, Voting, False)
+        Dim Options As New GraphOptionsDialog(Voting, Graph)
+        Options.Show()
+        Assert.True(Options.CheckHideAnswer.Checked)
+        Options.ComboQuestion.SelectedIndex = 0
+        Assert.False(Options.CheckHideAnswer.Checked)
+
+        Options.RadioPlotAbsoluteValues.Checked = True
+        Options.CheckShowWeighted.Checked = True
+        Click(Options.Cancel_Button)
+        Assert.Equal(1.0, CDbl(Graph.Super2d3dGraph.Series(0)(2)))
+        Assert.DoesNotContain("Weighted", Graph.Super2d3dGraph.Title)
+        Assert.True(Graph.RevealCorrectAnswerToolStripMenuItem.Enabled)
     End Sub
 
     <Fact>

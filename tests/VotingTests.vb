@@ -76,6 +76,17 @@ Public Class VotingTests
         Assert.Equal(2, Voting.KeypadQuestion(0).NR)
         Assert.Equal(0.0F, Voting.Keypad(0).TotalScore)
         Assert.Equal(1.0F, Voting.Keypad(1).TotalScore)
+
+        Voting = StartVote(Sub(PPT)
+                               PPT.UseTimeControlledWeights = True
+                               PPT.EndWeight = 1
+                           End Sub).VotingResults
+        Voting.Insert(1, 3, 15, 0)
+        Voting.TildeCode2Value("~MKON(99)")
+        Voting.Insert(99, 3, 60, 0)
+        Assert.Equal(4.0F, Voting.Keypad(0).TotalScore)
+        Voting.Insert(99, 2, 70, 0)
+        Assert.Equal(0.0F, Voting.Keypad(0).TotalScore)
     End Sub
 
     <Fact>
@@ -89,6 +100,13 @@ Public Class VotingTests
         Assert.Equal(0.0F, Voting.Keypad(0).TotalTime)
         Assert.Equal(1, Voting.ActiveKeypads)
         Assert.Equal("0", Voting.lblNR.Text)
+
+        Voting.InitVote(Voting.KeypadQuestion(0).PresentationName, 310, 0)
+        Voting.Insert(1, 1, 1, 1)
+        Voting.InitVote(Voting.KeypadQuestion(0).PresentationName, Voting.KeypadQuestion(0).SlideID, 0)
+        Voting.FinalizeVote()
+        Assert.Equal(2, Voting.TotalQuestions)
+        Assert.Equal(310, Voting.KeypadQuestion(1).SlideID)
     End Sub
 
     <Fact>
@@ -137,6 +155,7 @@ Public Class VotingTests
         Assert.Equal("2", Voting.TildeCode2Value("~NANS1GROUP2"))
         Assert.Equal("1", Voting.TildeCode2Value("~NANS3GROUP1(300)"))
         Assert.Equal("7", Voting.TildeCode2Value("~SANS1"))
+        Assert.Equal("9", Voting.TildeCode2Value("~SANS2"))
         Assert.Equal("Syntax Error", Voting.TildeCode2Value("~TAN"))
         Assert.Equal(100, Voting.RiskGraph("~RISKGRAPH(300 310)", 100, 100).Width)
     End Sub
