@@ -299,6 +299,7 @@ Public Class ConnectDialog
                                 Brinofen(i).StopVote()
                                 My.Settings.PortName = Brinofen(i).SerialPort.PortName
                                 My.Settings.BaudRate = 19200
+                                Brinofen(i).SerialPort.BaudRate = 19200
                                 Brinofen(i).StartVote()
                                 ListCOMports.Items(i) = Brinofen(i).SerialPort.PortName & " " & Format(Brinofen(i).SerialPort.BaudRate / 1000, "0.0") & " Kbps: Available"
                             End If
@@ -335,6 +336,7 @@ Public Class ConnectDialog
                                     My.Settings.BaudRate = 19200
                             End Select
 
+                            Brinofen(ComPortComboBox.SelectedIndex).SerialPort.BaudRate = My.Settings.BaudRate
                             Brinofen(ComPortComboBox.SelectedIndex).StartVote()
                             ListCOMports.Items(ComPortComboBox.SelectedIndex) = Brinofen(ComPortComboBox.SelectedIndex).SerialPort.PortName & " " & Format(Brinofen(ComPortComboBox.SelectedIndex).SerialPort.BaudRate / 1000, "0.0") & " Kbps: Available"
                         End If
