@@ -107,7 +107,7 @@ Public Class HITTsystem
     ''' Pointer size in bits: 4 bytes gives 32 and 8 bytes gives 64. This picks which native library
     ''' decodes packets.
     ''' </summary>
-    Private Environment As Integer = Runtime.InteropServices.Marshal.SizeOf(GetType(IntPtr)) * 8
+    Private PointerBits As Integer = Runtime.InteropServices.Marshal.SizeOf(GetType(IntPtr)) * 8
     Private Sub Timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer.Tick
         Dim Bytes(9) As Byte
         ' Pinned so that ptr and the address of Bytes(0) stay valid during the native calls. The
@@ -125,7 +125,7 @@ Public Class HITTsystem
             Dim ID As Long
             Dim Key As Long
             Dim ret As Long
-            If (Environment = 32) Then
+            If (PointerBits = 32) Then
                 ret = hitt_inspect_32(Bytes(0), ID, Key)
             Else
                 ret = hitt_inspect_64(ptr, ID, Key)
@@ -152,7 +152,7 @@ Public Class HITTsystem
                     Bytes(7) = Bytes(8)
                     Bytes(8) = Bytes(9)
                     Bytes(9) = RawVotes.Dequeue
-                    If (Environment = 32) Then
+                    If (PointerBits = 32) Then
                         ret = hitt_inspect_32(Bytes(0), ID, Key)
                     Else
                         ret = hitt_inspect_64(ptr, ID, Key)
@@ -226,10 +226,10 @@ ende:
 
 
     Private Sub SerialPort_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort.DataReceived
-        Dim easd As Integer
+        Dim i As Integer
         ' On any read error the loop ends quietly, and bytes already read stay queued.
         On Error GoTo ende
-        For easd = 1 To SerialPort.BytesToRead
+        For i = 1 To SerialPort.BytesToRead
             RawVotes.Enqueue(SerialPort.ReadByte)
         Next
 ende:
