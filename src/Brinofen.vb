@@ -213,7 +213,7 @@ Public Class ExcelReport
 
             'OLD EXCEL REPORT HERE FOR CONVERSION USE
             'Not nescessary, but used in case of failure to write data 
-            Dim SWO As System.IO.StreamWriter = Nothing
+            Dim CSVWriter As System.IO.StreamWriter = Nothing
             Try
                 VotingObj.Cursor = Cursors.WaitCursor
 
@@ -221,33 +221,33 @@ Public Class ExcelReport
                 If Filename.LastIndexOf(".") > 0 Then
                     Filename = Filename.Substring(0, Filename.LastIndexOf("."))
                 End If
-                SWO = New System.IO.StreamWriter(Filename & ".csv", False)
+                CSVWriter = New System.IO.StreamWriter(Filename & ".csv", False)
 
                 'CREATE SUMMARY STATISTICS HEADER FOR TABLE OF ANSWERS
                 Dim i, k As Integer 'counter variables
                 Dim s As String 'help string for temporary storage
-                SWO.WriteLine("Results from Brinofen")
-                SWO.WriteLine("Date:" & vbTab & Format(Now(), "D").ToString)
-                SWO.WriteLine("Time:" & vbTab & Format(Now(), "T").ToString)
-                SWO.WriteLine("")
-                SWO.WriteLine("")
+                CSVWriter.WriteLine("Results from Brinofen")
+                CSVWriter.WriteLine("Date:" & vbTab & Format(Now(), "D").ToString)
+                CSVWriter.WriteLine("Time:" & vbTab & Format(Now(), "T").ToString)
+                CSVWriter.WriteLine("")
+                CSVWriter.WriteLine("")
                 s = "Table of answers" & vbTab & vbTab & "Presentation:" & vbTab
                 For i = 0 To VotingObj.TotalQuestions - 1
                     s = s & VotingObj.KeypadQuestion(i).PresentationName & vbTab & vbTab
                 Next i
-                SWO.WriteLine(s.Substring(0, s.Length - 2))
+                CSVWriter.WriteLine(s.Substring(0, s.Length - 2))
 
                 s = vbTab & vbTab & "Slide ID:" & vbTab
                 For i = 0 To VotingObj.TotalQuestions - 1
                     s = s & VotingObj.KeypadQuestion(i).SlideID.ToString & vbTab & vbTab
                 Next i
-                SWO.WriteLine(s.Substring(0, s.Length - 2))
+                CSVWriter.WriteLine(s.Substring(0, s.Length - 2))
 
                 s = vbTab & vbTab & "Question:" & vbTab
                 For i = 0 To VotingObj.TotalQuestions - 1
                     s = s & VotingObj.KeypadQuestion(i).Question & vbTab & "Count" & vbTab
                 Next i
-                SWO.WriteLine(s.Substring(0, s.Length - 1))
+                CSVWriter.WriteLine(s.Substring(0, s.Length - 1))
 
                 'PRINT ALTERNATIVES TO THE EXCEL SHEET
                 For k = 1 To 10
@@ -260,18 +260,18 @@ Public Class ExcelReport
                             s = s & vbTab
                         End If
                     Next i
-                    SWO.WriteLine(s.Substring(0, s.Length - 1))
+                    CSVWriter.WriteLine(s.Substring(0, s.Length - 1))
                 Next k
 
-                SWO.WriteLine("")
-                SWO.WriteLine("")
+                CSVWriter.WriteLine("")
+                CSVWriter.WriteLine("")
 
                 'SUMMARY STATISTICS
                 s = "Summary statistics" & vbTab & vbTab & "Total answers" & vbTab & vbTab
                 For i = 0 To VotingObj.TotalQuestions - 1
                     s = s & VotingObj.KeypadQuestion(i).NR & vbTab & vbTab
                 Next i
-                SWO.WriteLine(s.Substring(0, s.Length - 2))
+                CSVWriter.WriteLine(s.Substring(0, s.Length - 2))
 
                 'AVERAGE
                 Dim Average As Single 'mean value of answers
@@ -289,7 +289,7 @@ Public Class ExcelReport
                         s = s & vbTab & vbTab
                     End If
                 Next i
-                SWO.WriteLine(s.Substring(0, s.Length - 2))
+                CSVWriter.WriteLine(s.Substring(0, s.Length - 2))
 
                 'STANDARD DEVIATION
                 s = vbTab & vbTab & "Standard deviation" & vbTab & vbTab
@@ -311,7 +311,7 @@ Public Class ExcelReport
                         s = s & vbTab & vbTab
                     End If
                 Next i
-                SWO.WriteLine(s.Substring(0, s.Length - 2))
+                CSVWriter.WriteLine(s.Substring(0, s.Length - 2))
 
                 'NUMBER OF CORRECT ANSWERS
                 s = vbTab & vbTab & "Nr of correct answers" & vbTab & vbTab
@@ -322,7 +322,7 @@ Public Class ExcelReport
                         s = s & "N/A" & vbTab & vbTab
                     End If
                 Next i
-                SWO.WriteLine(s.Substring(0, s.Length - 2))
+                CSVWriter.WriteLine(s.Substring(0, s.Length - 2))
 
                 'CORRECT ANSWER (if predefined)
                 s = vbTab & vbTab & "Correct answer(s)" & vbTab & vbTab
@@ -333,17 +333,17 @@ Public Class ExcelReport
                         s = s & "N/A" & vbTab & vbTab
                     End If
                 Next i
-                SWO.WriteLine(s.Substring(0, s.Length - 2))
+                CSVWriter.WriteLine(s.Substring(0, s.Length - 2))
 
                 'INDIVIDUAL ANSWER TABLE HEADER
-                SWO.WriteLine("")
-                SWO.WriteLine("")
+                CSVWriter.WriteLine("")
+                CSVWriter.WriteLine("")
                 s = "Keypad ID" & vbTab & "Name" & vbTab & "Score" & vbTab & "Total time" & vbTab
                 For i = 0 To VotingObj.TotalQuestions - 1
                     s = s & "Q" & Format(i + 1, "0") & "-Answer" & vbTab
                     s = s & "Q" & Format(i + 1, "0") & "-Time" & vbTab
                 Next i
-                SWO.WriteLine(s.Substring(0, s.Length - 1))
+                CSVWriter.WriteLine(s.Substring(0, s.Length - 1))
 
                 'INDIVIDUAL ANSWER TABLE
                 For k = 0 To VotingObj.ActiveKeypads - 1
@@ -360,13 +360,13 @@ Public Class ExcelReport
                             s = s & vbTab
                         End If
                     Next i
-                    SWO.WriteLine(s.Substring(0, s.Length - 1))
+                    CSVWriter.WriteLine(s.Substring(0, s.Length - 1))
                 Next k
-                SWO.Close()
+                CSVWriter.Close()
                 MsgBox("Failed to create Excel file. Instead, data was saved in " & Filename & ".csv. Data in csv-files can be imported to Excel.", vbInformation, "Information")
                 VotingObj.IsSaved = True
             Catch
-                If SWO IsNot Nothing Then SWO.Close()
+                If CSVWriter IsNot Nothing Then CSVWriter.Close()
                 MsgBox("Error occured while writing to the file.", vbExclamation, "Error")
             End Try
 

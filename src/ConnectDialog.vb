@@ -1,4 +1,3 @@
-Imports LC_01
 Imports System.IO.Ports
 ''' <summary>
 ''' Settings change live while the dialog is open. New keeps the old values so that Cancel, or a
@@ -16,8 +15,6 @@ Public Class ConnectDialog
     ''' handlers check for that before use.
     ''' </summary>
     Private Brinofen As HITTsystem()
-    Private NrOfCOMports As Integer
-    Private Temp As Boolean
 
     ''' <summary>
     ''' The saved values must be taken before Load changes any setting.
