@@ -989,7 +989,7 @@ Public Class VotingResults
             Dim i As Integer
             Dim WinnerRank As Integer
             Dim j As Integer
-            Dim LeftPointer, RightPointer, MiddlePointer, AnswerTie, MiddlePointerStandardTime As Integer
+            Dim LeftPointer, RightPointer, MiddlePointer, Group, BestGroup As Integer
             Dim IQCurrentScore As Single
             Dim TempGroup() As GroupType
             ReDim TempGroup(10)
@@ -1043,55 +1043,55 @@ Public Class VotingResults
                 If CurrentGroupAssignment >= 0 Then
                     ' The keypad's answer to the group question selects its group. Keypads that
                     ' did not answer it (-99) join no group.
-                    AnswerTie = KeypadQuestion(CurrentGroupAssignment).IndividualAnswers(Keypad(i).AnswerPointer)
-                    If AnswerTie >= KeypadQuestion(CurrentGroupAssignment).MinKey And AnswerTie <= KeypadQuestion(CurrentGroupAssignment).MaxKey Then
-                        TempGroup(AnswerTie).AverageScore += Keypad(i).TotalScore
-                        TempGroup(AnswerTie).AverageTime += Keypad(i).TotalTime
-                        TempGroup(AnswerTie).N += 1
-                        If Keypad(i).TotalScore > TempGroup(AnswerTie).BestIndividualScore Then
-                            TempGroup(AnswerTie).BestIndividualScore = Keypad(i).TotalScore
-                            TempGroup(AnswerTie).BestIndividualTime = Keypad(i).TotalTime
-                        ElseIf Keypad(i).TotalScore = TempGroup(AnswerTie).BestIndividualScore And Keypad(i).TotalTime < TempGroup(AnswerTie).BestIndividualTime Then
-                            TempGroup(AnswerTie).BestIndividualScore = Keypad(i).TotalScore
-                            TempGroup(AnswerTie).BestIndividualTime = Keypad(i).TotalTime
+                    Group = KeypadQuestion(CurrentGroupAssignment).IndividualAnswers(Keypad(i).AnswerPointer)
+                    If Group >= KeypadQuestion(CurrentGroupAssignment).MinKey And Group <= KeypadQuestion(CurrentGroupAssignment).MaxKey Then
+                        TempGroup(Group).AverageScore += Keypad(i).TotalScore
+                        TempGroup(Group).AverageTime += Keypad(i).TotalTime
+                        TempGroup(Group).N += 1
+                        If Keypad(i).TotalScore > TempGroup(Group).BestIndividualScore Then
+                            TempGroup(Group).BestIndividualScore = Keypad(i).TotalScore
+                            TempGroup(Group).BestIndividualTime = Keypad(i).TotalTime
+                        ElseIf Keypad(i).TotalScore = TempGroup(Group).BestIndividualScore And Keypad(i).TotalTime < TempGroup(Group).BestIndividualTime Then
+                            TempGroup(Group).BestIndividualScore = Keypad(i).TotalScore
+                            TempGroup(Group).BestIndividualTime = Keypad(i).TotalTime
                         End If
                     End If
                 End If
             Next
             If CurrentGroupAssignment >= 0 Then
-                For AnswerTie = 1 To KeypadQuestion(CurrentGroupAssignment).MaxKey
-                    TempGroup(AnswerTie).Name = KeypadQuestion(CurrentGroupAssignment).AlternativeAnswers(AnswerTie)
+                For Group = 1 To KeypadQuestion(CurrentGroupAssignment).MaxKey
+                    TempGroup(Group).Name = KeypadQuestion(CurrentGroupAssignment).AlternativeAnswers(Group)
                     ' Sums become averages here. An empty group gets score 0 and time 999999, so
                     ' it ranks behind any group with the same score.
-                    If TempGroup(AnswerTie).N > 0 Then TempGroup(AnswerTie).AverageScore /= TempGroup(AnswerTie).N Else TempGroup(AnswerTie).AverageScore = 0
-                    If TempGroup(AnswerTie).N > 0 Then TempGroup(AnswerTie).AverageTime /= TempGroup(AnswerTie).N Else TempGroup(AnswerTie).AverageTime = 999999
+                    If TempGroup(Group).N > 0 Then TempGroup(Group).AverageScore /= TempGroup(Group).N Else TempGroup(Group).AverageScore = 0
+                    If TempGroup(Group).N > 0 Then TempGroup(Group).AverageTime /= TempGroup(Group).N Else TempGroup(Group).AverageTime = 999999
                 Next
-                ' Selection ranking: each pass takes the best of TempGroup(1..AnswerTie), with
-                ' ties keeping the lower index, and stores it at rank MaxKey-AnswerTie+1. For
+                ' Selection ranking: each pass takes the best of TempGroup(1..Group), with
+                ' ties keeping the lower index, and stores it at rank MaxKey-Group+1. For
                 ' MaxKey 3, the first pass fills WinnerGroup(1).
-                For AnswerTie = KeypadQuestion(CurrentGroupAssignment).MaxKey To 1 Step -1
-                    MiddlePointerStandardTime = 1
-                    For j = 1 To AnswerTie
+                For Group = KeypadQuestion(CurrentGroupAssignment).MaxKey To 1 Step -1
+                    BestGroup = 1
+                    For j = 1 To Group
                         ' CalcGroupMethod 1 ranks by average; any other value ranks by the group's
                         ' best single keypad.
                         If My.Settings.CalcGroupMethod = 1 Then 'Average
-                            If TempGroup(j).AverageScore > TempGroup(MiddlePointerStandardTime).AverageScore Then
-                                MiddlePointerStandardTime = j
-                            ElseIf TempGroup(j).AverageScore = TempGroup(MiddlePointerStandardTime).AverageScore And TempGroup(j).AverageTime < TempGroup(MiddlePointerStandardTime).AverageTime Then
-                                MiddlePointerStandardTime = j
+                            If TempGroup(j).AverageScore > TempGroup(BestGroup).AverageScore Then
+                                BestGroup = j
+                            ElseIf TempGroup(j).AverageScore = TempGroup(BestGroup).AverageScore And TempGroup(j).AverageTime < TempGroup(BestGroup).AverageTime Then
+                                BestGroup = j
                             End If
                         Else 'Best individual answer
-                            If TempGroup(j).BestIndividualScore > TempGroup(MiddlePointerStandardTime).BestIndividualScore Then
-                                MiddlePointerStandardTime = j
-                            ElseIf TempGroup(j).BestIndividualScore = TempGroup(MiddlePointerStandardTime).BestIndividualScore And TempGroup(j).BestIndividualTime < TempGroup(MiddlePointerStandardTime).BestIndividualTime Then
-                                MiddlePointerStandardTime = j
+                            If TempGroup(j).BestIndividualScore > TempGroup(BestGroup).BestIndividualScore Then
+                                BestGroup = j
+                            ElseIf TempGroup(j).BestIndividualScore = TempGroup(BestGroup).BestIndividualScore And TempGroup(j).BestIndividualTime < TempGroup(BestGroup).BestIndividualTime Then
+                                BestGroup = j
                             End If
                         End If
                     Next
-                    WinnerGroup(KeypadQuestion(CurrentGroupAssignment).MaxKey - AnswerTie + 1) = TempGroup(MiddlePointerStandardTime)
-                    ' Removes the chosen group by shifting the rest left, so 1..AnswerTie-1 holds
+                    WinnerGroup(KeypadQuestion(CurrentGroupAssignment).MaxKey - Group + 1) = TempGroup(BestGroup)
+                    ' Removes the chosen group by shifting the rest left, so 1..Group-1 holds
                     ' the groups still unranked.
-                    For j = MiddlePointerStandardTime To AnswerTie - 1
+                    For j = BestGroup To Group - 1
                         TempGroup(j) = TempGroup(j + 1)
                     Next
                 Next
@@ -1167,103 +1167,104 @@ Public Class VotingResults
     ''' on slide 5, and group answer 3 of the current group assignment question.
     ''' </summary>
     Public Function TildeCode2Value(ByVal TildeCode As String) As String
-        Dim LineID As String
+        Dim CodeTag As String
         Dim GroupingOption As Integer
         Dim CheckID As Integer
         Dim IntegerPartA As String
-        Dim DecimalPointQ As Integer
-        Dim IntegerPartQ As String
-        Dim IntegerPartG As String
+        Dim DecimalPoint As Integer
+        Dim DecimalsPart As String
+        Dim QuestionRefPart As String
         Dim j As Integer
         Dim Found As Boolean
         Dim IntegerPartGrouping As String
         Dim n As Integer
         Dim k As Integer
-        Dim Answer As Integer
+        Dim QuestionRef As Integer
         Dim Group As Integer
 
         Dim TildeCodeArray(,) As Integer
         Dim TempSum As Integer
         Dim TempSum2 As Single
         Dim TempSum3 As Single
-        Dim PercentLimiter As String
+        Dim GroupingRefPart As String
 
         Dim TempKeypad As KeypadType
         Dim i As Integer
         Dim MaxValue As Integer
-        Dim CheckGroup As Integer
-        Dim GroupTie As Integer
+        Dim GroupStart As Integer
+        Dim Bracket As Integer
+        Dim GroupingRef As Integer
 
         Dim IQTempKeypad As KeypadType
         Dim TempAnswer As Integer
-        Dim diffanswer As Integer
+        Dim GroupAnswer As Integer
 
         Try
             Dim TildeCodeTemp As String
 
             TildeCodeTemp = Trim(TildeCode)
             ' Codes shorter than five characters throw here, which returns "Syntax Error".
-            LineID = TildeCodeTemp.Substring(0, 5)
+            CodeTag = TildeCodeTemp.Substring(0, 5)
             IntegerPartA = TildeCodeTemp.Substring(5, TildeCodeTemp.Length - 5)
-            IntegerPartQ = "0"
-            IntegerPartG = "0"
+            DecimalsPart = "0"
+            QuestionRefPart = "0"
             IntegerPartGrouping = "-99"
-            PercentLimiter = "0"
+            GroupingRefPart = "0"
             ReDim TildeCodeArray(0, 0)
 
             If IntegerPartA.Length > 0 Then
                 'Grouping
-                CheckGroup = IntegerPartA.ToUpper.IndexOf("GROUP")
-                Select Case CheckGroup
+                GroupStart = IntegerPartA.ToUpper.IndexOf("GROUP")
+                Select Case GroupStart
                     Case -1
                         IntegerPartGrouping = "-99"
-                        PercentLimiter = "0"
+                        GroupingRefPart = "0"
                     Case Else
-                        IntegerPartGrouping = IntegerPartA.Substring(CheckGroup + 5, IntegerPartA.Length - CheckGroup - 5)
+                        IntegerPartGrouping = IntegerPartA.Substring(GroupStart + 5, IntegerPartA.Length - GroupStart - 5)
                         ' Removes "GROUP" and what follows, leaving only the answer, decimals and
                         ' question ref for the steps below.
                         IntegerPartA = IntegerPartA.Substring(0, IntegerPartA.Length - IntegerPartGrouping.Length - 5)
-                        GroupTie = IntegerPartGrouping.IndexOf("(")
-                        Select Case GroupTie
+                        Bracket = IntegerPartGrouping.IndexOf("(")
+                        Select Case Bracket
                             Case -1
-                                PercentLimiter = "0"
+                                GroupingRefPart = "0"
                             Case 0
                                 ' The bracket text is taken up to the last character, so ")" has
                                 ' to end the group part. "3(2)" gives group 3, with the grouping
                                 ' question on slide 2.
-                                PercentLimiter = IntegerPartGrouping.Substring(GroupTie + 1, IntegerPartGrouping.Length - GroupTie - 2)
+                                GroupingRefPart = IntegerPartGrouping.Substring(Bracket + 1, IntegerPartGrouping.Length - Bracket - 2)
                                 IntegerPartGrouping = "0"
                             Case Else
-                                PercentLimiter = IntegerPartGrouping.Substring(GroupTie + 1, IntegerPartGrouping.Length - GroupTie - 2)
-                                IntegerPartGrouping = IntegerPartGrouping.Substring(0, GroupTie)
+                                GroupingRefPart = IntegerPartGrouping.Substring(Bracket + 1, IntegerPartGrouping.Length - Bracket - 2)
+                                IntegerPartGrouping = IntegerPartGrouping.Substring(0, Bracket)
                         End Select
                 End Select
                 ' Group
-                GroupTie = IntegerPartA.IndexOf("(")
-                Select Case GroupTie
+                Bracket = IntegerPartA.IndexOf("(")
+                Select Case Bracket
                     Case -1
-                        IntegerPartG = "0"
+                        QuestionRefPart = "0"
                     Case 0
                         ' Same rule for "(ref)" in the answer part: ")" must be the last character
                         ' left once the GROUP part is removed.
-                        IntegerPartG = IntegerPartA.Substring(GroupTie + 1, IntegerPartA.Length - GroupTie - 2)
-                        IntegerPartQ = "0"
+                        QuestionRefPart = IntegerPartA.Substring(Bracket + 1, IntegerPartA.Length - Bracket - 2)
+                        DecimalsPart = "0"
                         IntegerPartA = "0"
                     Case Else
-                        IntegerPartG = IntegerPartA.Substring(GroupTie + 1, IntegerPartA.Length - GroupTie - 2)
-                        IntegerPartA = IntegerPartA.Substring(0, GroupTie)
+                        QuestionRefPart = IntegerPartA.Substring(Bracket + 1, IntegerPartA.Length - Bracket - 2)
+                        IntegerPartA = IntegerPartA.Substring(0, Bracket)
                 End Select
                 ' Question
-                DecimalPointQ = IntegerPartA.IndexOf(".")
-                Select Case (DecimalPointQ)
+                DecimalPoint = IntegerPartA.IndexOf(".")
+                Select Case (DecimalPoint)
                     Case -1
-                        IntegerPartQ = "0"
+                        DecimalsPart = "0"
                     Case 0
-                        IntegerPartQ = IntegerPartA.Substring(DecimalPointQ + 1, IntegerPartA.Length - DecimalPointQ - 1)
+                        DecimalsPart = IntegerPartA.Substring(DecimalPoint + 1, IntegerPartA.Length - DecimalPoint - 1)
                         IntegerPartA = "0"
                     Case Else
-                        IntegerPartQ = IntegerPartA.Substring(DecimalPointQ + 1, IntegerPartA.Length - DecimalPointQ - 1)
-                        IntegerPartA = IntegerPartA.Substring(0, DecimalPointQ)
+                        DecimalsPart = IntegerPartA.Substring(DecimalPoint + 1, IntegerPartA.Length - DecimalPoint - 1)
+                        IntegerPartA = IntegerPartA.Substring(0, DecimalPoint)
                 End Select
             Else
                 IntegerPartA = "0"
@@ -1278,26 +1279,26 @@ Public Class VotingResults
             Else
                 n = 0
             End If
-            If IsNumeric(IntegerPartQ) Then
-                k = CInt(IntegerPartQ)
+            If IsNumeric(DecimalsPart) Then
+                k = CInt(DecimalsPart)
             Else
                 k = 0
             End If
 
-            If IsNumeric(IntegerPartG) Then
-                Answer = CInt(IntegerPartG)
+            If IsNumeric(QuestionRefPart) Then
+                QuestionRef = CInt(QuestionRefPart)
             Else
-                Answer = 0
+                QuestionRef = 0
             End If
             If IsNumeric(IntegerPartGrouping) Then
                 Group = CInt(IntegerPartGrouping)
             Else
                 Group = -99
             End If
-            If IsNumeric(PercentLimiter) Then
-                GroupTie = CInt(PercentLimiter)
+            If IsNumeric(GroupingRefPart) Then
+                GroupingRef = CInt(GroupingRefPart)
             Else
-                GroupTie = 0
+                GroupingRef = 0
             End If
 
 
@@ -1306,9 +1307,9 @@ Public Class VotingResults
             ' previous one. 0 is the current question. A positive value is a SlideID in the
             ' current question's presentation, searched from the newest question back, and -99 if
             ' it is not found.
-            Select Case (Answer)
+            Select Case (QuestionRef)
                 Case Is < 0
-                    CheckID = CurrentQuestion + Answer
+                    CheckID = CurrentQuestion + QuestionRef
                 Case 0
                     CheckID = CurrentQuestion
                 Case Is > 0
@@ -1316,7 +1317,7 @@ Public Class VotingResults
                     j = TotalQuestions
                     While j > 0 And Not Found
                         j = j - 1
-                        Found = (KeypadQuestion(j).SlideID = Answer And KeypadQuestion(j).PresentationName = KeypadQuestion(CurrentQuestion).PresentationName)
+                        Found = (KeypadQuestion(j).SlideID = QuestionRef And KeypadQuestion(j).PresentationName = KeypadQuestion(CurrentQuestion).PresentationName)
                     End While
                     If Found Then
                         CheckID = j
@@ -1326,9 +1327,9 @@ Public Class VotingResults
             End Select
             ' The grouping reference follows the same rule, except that 0 means
             ' CurrentGroupAssignment.
-            Select Case (GroupTie)
+            Select Case (GroupingRef)
                 Case Is < 0
-                    GroupingOption = CurrentQuestion + GroupTie
+                    GroupingOption = CurrentQuestion + GroupingRef
                 Case 0
                     GroupingOption = CurrentGroupAssignment
                 Case Is > 0
@@ -1336,7 +1337,7 @@ Public Class VotingResults
                     j = TotalQuestions
                     While j > 0 And Not Found
                         j = j - 1
-                        Found = (KeypadQuestion(j).SlideID = GroupTie And KeypadQuestion(j).PresentationName = KeypadQuestion(CurrentQuestion).PresentationName)
+                        Found = (KeypadQuestion(j).SlideID = GroupingRef And KeypadQuestion(j).PresentationName = KeypadQuestion(CurrentQuestion).PresentationName)
                     End While
                     If Found Then
                         GroupingOption = j
@@ -1358,9 +1359,9 @@ Public Class VotingResults
                 ' exactly one registered keypad, so every keypad is counted once.
                 For i = 0 To ActiveKeypads - 1
                     TempAnswer = KeypadQuestion(CheckID).IndividualAnswers(i)
-                    diffanswer = KeypadQuestion(GroupingOption).IndividualAnswers(i)
-                    If (TempAnswer >= KeypadQuestion(CheckID).MinKey And TempAnswer <= KeypadQuestion(CheckID).MaxKey) AndAlso (diffanswer >= KeypadQuestion(GroupingOption).MinKey And diffanswer <= KeypadQuestion(GroupingOption).MaxKey) Then
-                        TildeCodeArray(TempAnswer - 1, diffanswer - 1) += 1
+                    GroupAnswer = KeypadQuestion(GroupingOption).IndividualAnswers(i)
+                    If (TempAnswer >= KeypadQuestion(CheckID).MinKey And TempAnswer <= KeypadQuestion(CheckID).MaxKey) AndAlso (GroupAnswer >= KeypadQuestion(GroupingOption).MinKey And GroupAnswer <= KeypadQuestion(GroupingOption).MaxKey) Then
+                        TildeCodeArray(TempAnswer - 1, GroupAnswer - 1) += 1
                     End If
                 Next
             End If
@@ -1369,8 +1370,8 @@ Public Class VotingResults
             TildeCode2Value = "Syntax Error"
             ' ~MKON and ~MOFF work even when no question is resolved, so they can sit on any
             ' slide.
-            If (CheckID >= 0 And CheckID < TotalQuestions) Or LineID.ToUpper = "~MKON" Or LineID.ToUpper = "~MOFF" Then
-                Select Case LineID.ToUpper
+            If (CheckID >= 0 And CheckID < TotalQuestions) Or CodeTag.ToUpper = "~MKON" Or CodeTag.ToUpper = "~MOFF" Then
+                Select Case CodeTag.ToUpper
                     Case "~TANS"
                         ' Without a group this gives NR. With a group it counts the group's
                         ' members who answered this question.
@@ -1846,8 +1847,8 @@ Public Class VotingResults
                         MasterKeypad = True
                         ' The number in brackets is the master keypad ID, for example "~MKON(5)".
                         ' It only affects Insert on questions that have a correct answer.
-                        MasterKeypadID = Answer
-                        TildeCode2Value = "Master keypad=" & String.Format("{0:#}", Answer) & " on"
+                        MasterKeypadID = QuestionRef
+                        TildeCode2Value = "Master keypad=" & String.Format("{0:#}", QuestionRef) & " on"
                     Case "~MOFF"
                         MasterKeypad = False
                         TildeCode2Value = "Master keypad off"
@@ -2041,9 +2042,9 @@ Public Class VotingResults
     ''' without the last: three digits, then the second ID from position 4, as in "012 7".
     ''' </summary>
     Public Function RiskGraph(ByVal TildeCode As String, ByVal Height As Single, ByVal Width As Single) As Image
-        Dim GraphPPTShape1Image As Super2d3dGraphLibrary.Super2d3dGraph
+        Dim ShapeGraph As Super2d3dGraphLibrary.Super2d3dGraph
         Dim SeriesFactory1 As Super2d3dGraphLibrary.SeriesFactory
-        Dim GraphTypeText As String = ""
+        Dim SlideList As String = ""
         Dim i As Integer
         Dim n As Integer
         Dim SlideID1 As Integer
@@ -2057,10 +2058,10 @@ Public Class VotingResults
             MeanY = 0
             n = 0
             TildeCodeTemp = Trim(TildeCode)
-            GraphTypeText = Trim(TildeCodeTemp.Substring(11, TildeCodeTemp.Length - 12))
+            SlideList = Trim(TildeCodeTemp.Substring(11, TildeCodeTemp.Length - 12))
 
-            If IsNumeric(GraphTypeText.Substring(0, 3)) Then
-                SlideID1 = CInt(GraphTypeText.Substring(0, 3))
+            If IsNumeric(SlideList.Substring(0, 3)) Then
+                SlideID1 = CInt(SlideList.Substring(0, 3))
                 Found = False
                 i = TotalQuestions
                 ' A slide ID that is not found stays as given and is then used as a question
@@ -2072,8 +2073,8 @@ Public Class VotingResults
                 If Found Then SlideID1 = i
             End If
 
-            If IsNumeric(Trim(GraphTypeText.Substring(4, GraphTypeText.Length - 4))) Then
-                SlideID2 = CInt(Trim(GraphTypeText.Substring(4, GraphTypeText.Length - 4)))
+            If IsNumeric(Trim(SlideList.Substring(4, SlideList.Length - 4))) Then
+                SlideID2 = CInt(Trim(SlideList.Substring(4, SlideList.Length - 4)))
                 Found = False
                 i = TotalQuestions
                 While i > 0 And Not Found
@@ -2083,8 +2084,8 @@ Public Class VotingResults
                 If Found Then SlideID2 = i
             End If
 
-            GraphPPTShape1Image = New Super2d3dGraphLibrary.Super2d3dGraph()
-            With GraphPPTShape1Image
+            ShapeGraph = New Super2d3dGraphLibrary.Super2d3dGraph()
+            With ShapeGraph
                 .AutoRefresh = False
                 .Reset(True)
                 .Height = CInt(Round(Height + 0.5, 0))
@@ -2135,13 +2136,13 @@ Public Class VotingResults
                 If n > 0 Then
                     SeriesFactory1.NewSerie()
                     SeriesFactory1.AddPoint(MeanX / n, MeanY / n)
-                    SeriesFactory1.ApplyTo(GraphPPTShape1Image)
+                    SeriesFactory1.ApplyTo(ShapeGraph)
                 End If
                 .RefreshChart()
             End With
 
-            RiskGraph = GraphPPTShape1Image.Image
-            GraphPPTShape1Image.Dispose()
+            RiskGraph = ShapeGraph.Image
+            ShapeGraph.Dispose()
         Catch
             RiskGraph = My.Resources.syntaxerror
         End Try
@@ -2156,11 +2157,11 @@ Public Class VotingResults
         Dim i As Integer
         Dim j As Integer
         Dim n As Integer
-        Dim Max As Integer = -99
-        Dim SlideID As Integer = -99
+        Dim QuestionID As Integer = -99
+        Dim GroupingID As Integer = -99
         Dim TildeCodeArray(,) As Integer
         Dim SumAnswer As Integer
-        Dim MaxValueWeighted As Single = 0
+        Dim MaxPercent As Single = 0
         Dim MaxValue As Integer = 0
         Dim k As Integer
         Dim ValueLabels() As System.Collections.ArrayList
@@ -2168,10 +2169,10 @@ Public Class VotingResults
         Dim ValueColors() As System.Collections.ArrayList
         Dim ValueLabelsString() As String
 
-        Dim n1 As Integer
+        Dim SerieNumber As Integer
         Dim Found As Boolean
         Dim ValueLabelsTemp() As System.Collections.ArrayList
-        Dim aValuePairs() As System.Collections.ArrayList
+        Dim SerieValues() As System.Collections.ArrayList
         Dim TempAnswer As Integer
         Dim diffanswer As Integer
 
@@ -2181,8 +2182,8 @@ Public Class VotingResults
             Dim SlideList As String = ""
             ReDim TildeCodeArray(0, 0)
             SumAnswer = 0
-            n1 = 0
-            ReDim aValuePairs(0)
+            SerieNumber = 0
+            ReDim SerieValues(0)
             ReDim ValueLabelsTemp(0)
             ReDim ValueLabels(0)
             ReDim ValueColors(0)
@@ -2190,31 +2191,31 @@ Public Class VotingResults
             If TildeCodeTemp.Length > 7 Then SlideList = Trim(TildeCodeTemp.Substring(7, TildeCodeTemp.Length - 8))
             If SlideList.Length > 0 Then
                 If SlideList.Contains(",") Then
-                    If IsNumeric(Trim(SlideList.Substring(0, SlideList.IndexOf(",")))) Then Max = CInt(Trim(SlideList.Substring(0, SlideList.IndexOf(","))))
-                    If IsNumeric(Trim(SlideList.Substring(SlideList.IndexOf(",") + 1, SlideList.Length - SlideList.IndexOf(",") - 1))) Then SlideID = CInt(Trim(SlideList.Substring(SlideList.IndexOf(",") + 1, SlideList.Length - SlideList.IndexOf(",") - 1)))
+                    If IsNumeric(Trim(SlideList.Substring(0, SlideList.IndexOf(",")))) Then QuestionID = CInt(Trim(SlideList.Substring(0, SlideList.IndexOf(","))))
+                    If IsNumeric(Trim(SlideList.Substring(SlideList.IndexOf(",") + 1, SlideList.Length - SlideList.IndexOf(",") - 1))) Then GroupingID = CInt(Trim(SlideList.Substring(SlideList.IndexOf(",") + 1, SlideList.Length - SlideList.IndexOf(",") - 1)))
                 Else
-                    If IsNumeric(SlideList) Then Max = CInt(SlideList)
+                    If IsNumeric(SlideList) Then QuestionID = CInt(SlideList)
                 End If
                 Found = False
                 i = TotalQuestions
                 While i > 0 And Not Found
                     i = i - 1
-                    Found = (KeypadQuestion(i).SlideID = Max And KeypadQuestion(i).PresentationName = Addin.PowerPointApp.ActivePresentation.Name)
+                    Found = (KeypadQuestion(i).SlideID = QuestionID And KeypadQuestion(i).PresentationName = Addin.PowerPointApp.ActivePresentation.Name)
                 End While
-                If Found Then Max = i
-                If SlideID <> -99 Then
+                If Found Then QuestionID = i
+                If GroupingID <> -99 Then
                     Found = False
                     i = TotalQuestions
                     While i > 0 And Not Found
                         i = i - 1
-                        Found = (KeypadQuestion(i).SlideID = SlideID And KeypadQuestion(i).PresentationName = Addin.PowerPointApp.ActivePresentation.Name)
+                        Found = (KeypadQuestion(i).SlideID = GroupingID And KeypadQuestion(i).PresentationName = Addin.PowerPointApp.ActivePresentation.Name)
                     End While
-                    If Found Then SlideID = i
+                    If Found Then GroupingID = i
                 End If
 
-                Dim GraphPPTShape1 As Super2d3dGraphLibrary.Super2d3dGraph = New Super2d3dGraphLibrary.Super2d3dGraph
+                Dim ShapeGraph As Super2d3dGraphLibrary.Super2d3dGraph = New Super2d3dGraphLibrary.Super2d3dGraph
 
-                With GraphPPTShape1
+                With ShapeGraph
                     .AutoRefresh = False
                     .Reset(True)
                     .Height = 768
@@ -2245,57 +2246,57 @@ Public Class VotingResults
 
                     ' Without grouping, column 0 holds the count per answer (weighted with
                     ' ShowWeighted), and SumAnswer holds their total for percentages.
-                    If SlideID = -99 Then
-                        ReDim TildeCodeArray(KeypadQuestion(Max).MaxKey, 0)
-                        For i = 0 To KeypadQuestion(Max).MaxKey - 1
-                            If KeypadQuestion(Max).ShowWeighted Then
-                                TildeCodeArray(i, 0) = KeypadQuestion(Max).WeightedNA(i + 1)
-                                SumAnswer += KeypadQuestion(Max).WeightedNA(i + 1)
+                    If GroupingID = -99 Then
+                        ReDim TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, 0)
+                        For i = 0 To KeypadQuestion(QuestionID).MaxKey - 1
+                            If KeypadQuestion(QuestionID).ShowWeighted Then
+                                TildeCodeArray(i, 0) = KeypadQuestion(QuestionID).WeightedNA(i + 1)
+                                SumAnswer += KeypadQuestion(QuestionID).WeightedNA(i + 1)
                             Else
-                                TildeCodeArray(i, 0) = KeypadQuestion(Max).NA(i + 1)
-                                SumAnswer += KeypadQuestion(Max).NA(i + 1)
+                                TildeCodeArray(i, 0) = KeypadQuestion(QuestionID).NA(i + 1)
+                                SumAnswer += KeypadQuestion(QuestionID).NA(i + 1)
                             End If
                         Next
-                        For i = 0 To KeypadQuestion(Max).MaxKey - 1
+                        For i = 0 To KeypadQuestion(QuestionID).MaxKey - 1
                             If TildeCodeArray(i, 0) > MaxValue Then MaxValue = TildeCodeArray(i, 0)
                             If SumAnswer > 0 Then
-                                If TildeCodeArray(i, 0) / SumAnswer > MaxValueWeighted Then
-                                    MaxValueWeighted = TildeCodeArray(i, 0) / SumAnswer
+                                If TildeCodeArray(i, 0) / SumAnswer > MaxPercent Then
+                                    MaxPercent = TildeCodeArray(i, 0) / SumAnswer
                                 End If
                             End If
                         Next
                     Else
-                        If KeypadQuestion(SlideID).NR > 0 Then
+                        If KeypadQuestion(GroupingID).NR > 0 Then
                             ' The extra row MaxKey holds each group's total, so percentages are
                             ' per group. Four members of a group answering, three of them answer
                             ' 2, gives 75%.
-                            ReDim TildeCodeArray(KeypadQuestion(Max).MaxKey, KeypadQuestion(SlideID).MaxKey - 1)
-                            For i = 0 To KeypadQuestion(Max).MaxKey
-                                For j = 0 To KeypadQuestion(SlideID).MaxKey - 1
+                            ReDim TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, KeypadQuestion(GroupingID).MaxKey - 1)
+                            For i = 0 To KeypadQuestion(QuestionID).MaxKey
+                                For j = 0 To KeypadQuestion(GroupingID).MaxKey - 1
                                     TildeCodeArray(i, j) = 0
                                 Next
                             Next
                             For i = 0 To ActiveKeypads - 1
-                                TempAnswer = KeypadQuestion(Max).IndividualAnswers(Keypad(i).AnswerPointer)
-                                diffanswer = KeypadQuestion(SlideID).IndividualAnswers(Keypad(i).AnswerPointer)
-                                If (TempAnswer >= KeypadQuestion(Max).MinKey And TempAnswer <= KeypadQuestion(Max).MaxKey) AndAlso (diffanswer >= KeypadQuestion(SlideID).MinKey And diffanswer <= KeypadQuestion(SlideID).MaxKey) Then
-                                    If KeypadQuestion(Max).ShowWeighted Then
+                                TempAnswer = KeypadQuestion(QuestionID).IndividualAnswers(Keypad(i).AnswerPointer)
+                                diffanswer = KeypadQuestion(GroupingID).IndividualAnswers(Keypad(i).AnswerPointer)
+                                If (TempAnswer >= KeypadQuestion(QuestionID).MinKey And TempAnswer <= KeypadQuestion(QuestionID).MaxKey) AndAlso (diffanswer >= KeypadQuestion(GroupingID).MinKey And diffanswer <= KeypadQuestion(GroupingID).MaxKey) Then
+                                    If KeypadQuestion(QuestionID).ShowWeighted Then
                                         TildeCodeArray(TempAnswer - 1, diffanswer - 1) += Keypad(i).Weight
                                         SumAnswer += Keypad(i).Weight
-                                        TildeCodeArray(KeypadQuestion(Max).MaxKey, diffanswer - 1) += Keypad(i).Weight
+                                        TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, diffanswer - 1) += Keypad(i).Weight
                                     Else
                                         TildeCodeArray(TempAnswer - 1, diffanswer - 1) += 1
                                         SumAnswer += 1
-                                        TildeCodeArray(KeypadQuestion(Max).MaxKey, diffanswer - 1) += 1
+                                        TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, diffanswer - 1) += 1
                                     End If
                                 End If
                             Next
-                            For i = 0 To KeypadQuestion(Max).MaxKey - 1
-                                For j = 0 To KeypadQuestion(SlideID).MaxKey - 1
+                            For i = 0 To KeypadQuestion(QuestionID).MaxKey - 1
+                                For j = 0 To KeypadQuestion(GroupingID).MaxKey - 1
                                     If TildeCodeArray(i, j) > MaxValue Then MaxValue = TildeCodeArray(i, j)
-                                    If TildeCodeArray(KeypadQuestion(Max).MaxKey, j) > 0 Then
-                                        If TildeCodeArray(i, j) / TildeCodeArray(KeypadQuestion(Max).MaxKey, j) > MaxValueWeighted Then
-                                            MaxValueWeighted = TildeCodeArray(i, j) / TildeCodeArray(KeypadQuestion(Max).MaxKey, j)
+                                    If TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, j) > 0 Then
+                                        If TildeCodeArray(i, j) / TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, j) > MaxPercent Then
+                                            MaxPercent = TildeCodeArray(i, j) / TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, j)
                                         End If
                                     End If
                                 Next
@@ -2306,16 +2307,16 @@ Public Class VotingResults
                         End If
                     End If
 
-                    If SlideID <> -99 Then
-                        ReDim aValuePairs(KeypadQuestion(SlideID).MaxKey - 1)
-                        ReDim ValueLabelsTemp(KeypadQuestion(SlideID).MaxKey - 1)
-                        ReDim ValueColors(KeypadQuestion(SlideID).MaxKey - 1)
-                        ReDim ValueLabels(KeypadQuestion(SlideID).MaxKey - 1)
+                    If GroupingID <> -99 Then
+                        ReDim SerieValues(KeypadQuestion(GroupingID).MaxKey - 1)
+                        ReDim ValueLabelsTemp(KeypadQuestion(GroupingID).MaxKey - 1)
+                        ReDim ValueColors(KeypadQuestion(GroupingID).MaxKey - 1)
+                        ReDim ValueLabels(KeypadQuestion(GroupingID).MaxKey - 1)
                     End If
-                    ReDim ValueLabelsString(KeypadQuestion(Max).MaxKey - 1)
+                    ReDim ValueLabelsString(KeypadQuestion(QuestionID).MaxKey - 1)
                     .XAxisLabelsRotated90 = False
                     .XAxisHeight = 100
-                    Select Case KeypadQuestion(Max).ChartType
+                    Select Case KeypadQuestion(QuestionID).ChartType
                         Case 0 'Column
                             .Style = Super2d3dGraphLibrary.STYLE2D3D.STYLEColumn3D
                         Case 1 'Bar
@@ -2327,7 +2328,7 @@ Public Class VotingResults
                             .Style = Super2d3dGraphLibrary.STYLE2D3D.STYLECone3D
                             ' Cone width follows the answer count: 4 answers give 0.9*1024/4 =
                             ' 230, less 30, so 200.
-                            .Thickness = CInt(Round(0.9 * GraphPPTShape1.Width / (KeypadQuestion(Max).MaxKey - KeypadQuestion(Max).MinKey + 1), 0) - 30)
+                            .Thickness = CInt(Round(0.9 * ShapeGraph.Width / (KeypadQuestion(QuestionID).MaxKey - KeypadQuestion(QuestionID).MinKey + 1), 0) - 30)
                         Case 4
                             .Style = Super2d3dGraphLibrary.STYLE2D3D.STYLEStackedColumn3D
                     End Select
@@ -2340,27 +2341,27 @@ Public Class VotingResults
                     .ShowItemsLegend = False
                     .ShowDataTable = False
                     .ShowLegendInDataTable = False
-                    If KeypadQuestion(Max).ShowWeighted Then
-                        .Title = vbCrLf & KeypadQuestion(Max).Question & vbCrLf & "(Weighted result)"
+                    If KeypadQuestion(QuestionID).ShowWeighted Then
+                        .Title = vbCrLf & KeypadQuestion(QuestionID).Question & vbCrLf & "(Weighted result)"
                     Else
-                        .Title = vbCrLf & KeypadQuestion(Max).Question
+                        .Title = vbCrLf & KeypadQuestion(QuestionID).Question
                     End If
 
                     ' Label wrap width in characters: 100 split over the answers, so 4 answers
                     ' give 25 and 3 give 33.
-                    n = CInt(Round(100 / (KeypadQuestion(Max).MaxKey - KeypadQuestion(Max).MinKey + 1), 0))
+                    n = CInt(Round(100 / (KeypadQuestion(QuestionID).MaxKey - KeypadQuestion(QuestionID).MinKey + 1), 0))
                     If .Style <> Super2d3dGraphLibrary.STYLE2D3D.STYLEPie3D And .Style <> Super2d3dGraphLibrary.STYLE2D3D.STYLEStackedColumn3D Then
                         .YAxisScaleMode = Super2d3dGraphLibrary.SCALEMODE.SCALEMODEMINMAX
                         .YAxisScaleMinimum = 0
                         .ShowXAxis = True
                         .ShowYAxis = True
-                        If Not KeypadQuestion(Max).PlotAbsoluteValues Then
+                        If Not KeypadQuestion(QuestionID).PlotAbsoluteValues Then
                             .YAxisNumericFormat = "0%"
                             .ValuesFormat = "0%"
                             ' Percent axis: a top value of 0.42 rounds to a maximum of 0.5 with 5
                             ' dividers. From 0.7 up, the axis runs to 100%.
-                            If MaxValueWeighted < 0.7 Then
-                                .YAxisScaleMaximum = Round(MaxValueWeighted + 0.05, 1)
+                            If MaxPercent < 0.7 Then
+                                .YAxisScaleMaximum = Round(MaxPercent + 0.05, 1)
                                 .YAxisDividersCount = CInt(10 * .YAxisScaleMaximum)
                             Else
                                 .YAxisScaleMaximum = 1
@@ -2388,104 +2389,104 @@ Public Class VotingResults
                         End If
                     End If
 
-                    If SlideID = -99 Then
+                    If GroupingID = -99 Then
                         k = 1
-                        aValuePairs(n1) = New ArrayList()
-                        ValueLabelsTemp(n1) = New ArrayList()
-                        ValueLabels(n1) = New ArrayList()
-                        ValueColors(n1) = New ArrayList()
-                        For i = KeypadQuestion(Max).MinKey To KeypadQuestion(Max).MaxKey
-                            If Not KeypadQuestion(Max).PlotAbsoluteValues Then
+                        SerieValues(SerieNumber) = New ArrayList()
+                        ValueLabelsTemp(SerieNumber) = New ArrayList()
+                        ValueLabels(SerieNumber) = New ArrayList()
+                        ValueColors(SerieNumber) = New ArrayList()
+                        For i = KeypadQuestion(QuestionID).MinKey To KeypadQuestion(QuestionID).MaxKey
+                            If Not KeypadQuestion(QuestionID).PlotAbsoluteValues Then
                                 If SumAnswer > 0 Then
-                                    aValuePairs(n1).Add(TildeCodeArray(i - 1, k - 1) / SumAnswer)
-                                    ValueLabelsTemp(n1).Add(0)
-                                    ValueLabels(n1).Add(String.Format("{0:0%}", TildeCodeArray(i - 1, k - 1) / SumAnswer))
-                                    ValueLabelsString(i - KeypadQuestion(Max).MinKey) = WrapText(KeypadQuestion(Max).AlternativeAnswers(i), n)
+                                    SerieValues(SerieNumber).Add(TildeCodeArray(i - 1, k - 1) / SumAnswer)
+                                    ValueLabelsTemp(SerieNumber).Add(0)
+                                    ValueLabels(SerieNumber).Add(String.Format("{0:0%}", TildeCodeArray(i - 1, k - 1) / SumAnswer))
+                                    ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
                                 Else
-                                    aValuePairs(n1).Add(0)
-                                    ValueLabelsTemp(n1).Add(0)
-                                    ValueLabels(n1).Add("N/A")
-                                    ValueLabelsString(i - KeypadQuestion(Max).MinKey) = WrapText(KeypadQuestion(Max).AlternativeAnswers(i), n)
+                                    SerieValues(SerieNumber).Add(0)
+                                    ValueLabelsTemp(SerieNumber).Add(0)
+                                    ValueLabels(SerieNumber).Add("N/A")
+                                    ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
                                 End If
                             Else
-                                aValuePairs(n1).Add(TildeCodeArray(i - 1, k - 1))
-                                ValueLabelsTemp(n1).Add(0)
-                                ValueLabels(n1).Add(String.Format("{0:0}", TildeCodeArray(i - 1, k - 1)))
-                                ValueLabelsString(i - KeypadQuestion(Max).MinKey) = WrapText(KeypadQuestion(Max).AlternativeAnswers(i), n)
+                                SerieValues(SerieNumber).Add(TildeCodeArray(i - 1, k - 1))
+                                ValueLabelsTemp(SerieNumber).Add(0)
+                                ValueLabels(SerieNumber).Add(String.Format("{0:0}", TildeCodeArray(i - 1, k - 1)))
+                                ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
                             End If
                             ' With HideAnswer every bar is red, so the correct answer cannot be
                             ' spotted.
-                            If KeypadQuestion(Max).HideAnswer Then
-                                ValueColors(n1).Add(System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0)))
+                            If KeypadQuestion(QuestionID).HideAnswer Then
+                                ValueColors(SerieNumber).Add(System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0)))
                             Else
-                                ValueColors(n1).Add(System.Drawing.ColorTranslator.FromOle(RGB(CInt(KeypadQuestion(Max).Color(i).R), CInt(KeypadQuestion(Max).Color(i).G), CInt(KeypadQuestion(Max).Color(i).B))))
+                                ValueColors(SerieNumber).Add(System.Drawing.ColorTranslator.FromOle(RGB(KeypadQuestion(QuestionID).Color(i).R, KeypadQuestion(QuestionID).Color(i).G, KeypadQuestion(QuestionID).Color(i).B)))
                             End If
                         Next
-                        .Series = aValuePairs
+                        .Series = SerieValues
                         .ItemsLegend = ValueLabelsString
                         ' Pie and stacked charts take colours from SeriesColor, set below, instead
                         ' of ItemColors.
                         If .Style <> Super2d3dGraphLibrary.STYLE2D3D.STYLEPie3D And .Style <> Super2d3dGraphLibrary.STYLE2D3D.STYLEStackedColumn3D Then .ItemColors = ValueColors
                     Else
-                        For k = KeypadQuestion(SlideID).MinKey To KeypadQuestion(SlideID).MaxKey
+                        For k = KeypadQuestion(GroupingID).MinKey To KeypadQuestion(GroupingID).MaxKey
 
-                            aValuePairs(n1) = New ArrayList()
-                            ValueLabelsTemp(n1) = New ArrayList()
-                            ValueLabels(n1) = New ArrayList()
-                            ValueColors(n1) = New ArrayList()
-                            For i = KeypadQuestion(Max).MinKey To KeypadQuestion(Max).MaxKey
-                                If Not KeypadQuestion(Max).PlotAbsoluteValues Then
-                                    If KeypadQuestion(Max).MaxKey > 0 Then
-                                        If TildeCodeArray(KeypadQuestion(Max).MaxKey, k - 1) > 0 Then
-                                            aValuePairs(n1).Add(TildeCodeArray(i - 1, k - 1) / TildeCodeArray(KeypadQuestion(Max).MaxKey, k - 1))
-                                            ValueLabelsTemp(n1).Add(0)
-                                            ValueLabels(n1).Add(String.Format("{0:0%}", TildeCodeArray(i - 1, k - 1) / TildeCodeArray(KeypadQuestion(Max).MaxKey, k - 1)))
-                                            ValueLabelsString(i - KeypadQuestion(Max).MinKey) = WrapText(KeypadQuestion(Max).AlternativeAnswers(i), n)
+                            SerieValues(SerieNumber) = New ArrayList()
+                            ValueLabelsTemp(SerieNumber) = New ArrayList()
+                            ValueLabels(SerieNumber) = New ArrayList()
+                            ValueColors(SerieNumber) = New ArrayList()
+                            For i = KeypadQuestion(QuestionID).MinKey To KeypadQuestion(QuestionID).MaxKey
+                                If Not KeypadQuestion(QuestionID).PlotAbsoluteValues Then
+                                    If KeypadQuestion(QuestionID).MaxKey > 0 Then
+                                        If TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, k - 1) > 0 Then
+                                            SerieValues(SerieNumber).Add(TildeCodeArray(i - 1, k - 1) / TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, k - 1))
+                                            ValueLabelsTemp(SerieNumber).Add(0)
+                                            ValueLabels(SerieNumber).Add(String.Format("{0:0%}", TildeCodeArray(i - 1, k - 1) / TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, k - 1)))
+                                            ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
                                         Else
-                                            aValuePairs(n1).Add(0)
-                                            ValueLabelsTemp(n1).Add(0)
-                                            ValueLabels(n1).Add("N/A")
-                                            ValueLabelsString(i - KeypadQuestion(Max).MinKey) = WrapText(KeypadQuestion(Max).AlternativeAnswers(i), n)
+                                            SerieValues(SerieNumber).Add(0)
+                                            ValueLabelsTemp(SerieNumber).Add(0)
+                                            ValueLabels(SerieNumber).Add("N/A")
+                                            ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
                                         End If
                                     Else
-                                        aValuePairs(n1).Add(0)
-                                        ValueLabelsTemp(n1).Add(0)
-                                        ValueLabels(n1).Add("N/A")
-                                        ValueLabelsString(i - KeypadQuestion(Max).MinKey) = WrapText(KeypadQuestion(Max).AlternativeAnswers(i), n)
+                                        SerieValues(SerieNumber).Add(0)
+                                        ValueLabelsTemp(SerieNumber).Add(0)
+                                        ValueLabels(SerieNumber).Add("N/A")
+                                        ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
                                     End If
                                 Else
-                                    aValuePairs(n1).Add(TildeCodeArray(i - 1, k - 1))
-                                    ValueLabelsTemp(n1).Add(0)
-                                    ValueLabels(n1).Add(String.Format("{0:0}", TildeCodeArray(i - 1, k - 1)))
-                                    ValueLabelsString(i - KeypadQuestion(Max).MinKey) = WrapText(KeypadQuestion(Max).AlternativeAnswers(i), n)
+                                    SerieValues(SerieNumber).Add(TildeCodeArray(i - 1, k - 1))
+                                    ValueLabelsTemp(SerieNumber).Add(0)
+                                    ValueLabels(SerieNumber).Add(String.Format("{0:0}", TildeCodeArray(i - 1, k - 1)))
+                                    ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
                                 End If
                                 ' Grouped bars take their group's colour. Only the correct answer
                                 ' keeps its own colour, and only when HideAnswer is off.
-                                If KeypadQuestion(Max).HasCorrectAnswer Then
-                                    If KeypadQuestion(Max).HideAnswer Then
-                                        ValueColors(n1).Add(System.Drawing.ColorTranslator.FromOle(RGB(CInt(KeypadQuestion(SlideID).Color(k).R), CInt(KeypadQuestion(SlideID).Color(k).G), CInt(KeypadQuestion(SlideID).Color(k).B))))
+                                If KeypadQuestion(QuestionID).HasCorrectAnswer Then
+                                    If KeypadQuestion(QuestionID).HideAnswer Then
+                                        ValueColors(SerieNumber).Add(System.Drawing.ColorTranslator.FromOle(RGB(KeypadQuestion(GroupingID).Color(k).R, KeypadQuestion(GroupingID).Color(k).G, KeypadQuestion(GroupingID).Color(k).B)))
                                     Else
-                                        If KeypadQuestion(Max).CorrectAnswer = i Then
-                                            ValueColors(n1).Add(System.Drawing.ColorTranslator.FromOle(RGB(CInt(KeypadQuestion(Max).Color(i).R), CInt(KeypadQuestion(Max).Color(i).G), CInt(KeypadQuestion(Max).Color(i).B))))
+                                        If KeypadQuestion(QuestionID).CorrectAnswer = i Then
+                                            ValueColors(SerieNumber).Add(System.Drawing.ColorTranslator.FromOle(RGB(KeypadQuestion(QuestionID).Color(i).R, KeypadQuestion(QuestionID).Color(i).G, KeypadQuestion(QuestionID).Color(i).B)))
                                         Else
-                                            ValueColors(n1).Add(System.Drawing.ColorTranslator.FromOle(RGB(CInt(KeypadQuestion(SlideID).Color(k).R), CInt(KeypadQuestion(SlideID).Color(k).G), CInt(KeypadQuestion(SlideID).Color(k).B))))
+                                            ValueColors(SerieNumber).Add(System.Drawing.ColorTranslator.FromOle(RGB(KeypadQuestion(GroupingID).Color(k).R, KeypadQuestion(GroupingID).Color(k).G, KeypadQuestion(GroupingID).Color(k).B)))
                                         End If
                                     End If
                                 Else
-                                    ValueColors(n1).Add(System.Drawing.ColorTranslator.FromOle(RGB(CInt(KeypadQuestion(SlideID).Color(k).R), CInt(KeypadQuestion(SlideID).Color(k).G), CInt(KeypadQuestion(SlideID).Color(k).B))))
+                                    ValueColors(SerieNumber).Add(System.Drawing.ColorTranslator.FromOle(RGB(KeypadQuestion(GroupingID).Color(k).R, KeypadQuestion(GroupingID).Color(k).G, KeypadQuestion(GroupingID).Color(k).B)))
                                 End If
                             Next
-                            ' n1 stops at MaxKey-1, the last index of arrays sized from the group
-                            ' question's answer count.
-                            If k < KeypadQuestion(SlideID).MaxKey Then n1 += 1
+                            ' SerieNumber stops at MaxKey-1, the last index of arrays sized from the
+                            ' group question's answer count.
+                            If k < KeypadQuestion(GroupingID).MaxKey Then SerieNumber += 1
                         Next
 
-                        .Series = aValuePairs
-                        Dim SeriesLegendText(KeypadQuestion(SlideID).MaxKey - KeypadQuestion(SlideID).MinKey) As String
-                        Dim SeriesColor2(KeypadQuestion(SlideID).MaxKey - KeypadQuestion(SlideID).MinKey) As System.Drawing.Color
-                        For k = 1 To KeypadQuestion(SlideID).MaxKey
-                            SeriesLegendText(k - 1) = KeypadQuestion(SlideID).AlternativeAnswers(k)
-                            SeriesColor2(k - 1) = System.Drawing.ColorTranslator.FromOle(RGB(CInt(KeypadQuestion(SlideID).Color(k).R), CInt(KeypadQuestion(SlideID).Color(k).G), CInt(KeypadQuestion(SlideID).Color(k).B)))
+                        .Series = SerieValues
+                        Dim SeriesLegendText(KeypadQuestion(GroupingID).MaxKey - KeypadQuestion(GroupingID).MinKey) As String
+                        Dim SeriesColor2(KeypadQuestion(GroupingID).MaxKey - KeypadQuestion(GroupingID).MinKey) As System.Drawing.Color
+                        For k = 1 To KeypadQuestion(GroupingID).MaxKey
+                            SeriesLegendText(k - 1) = KeypadQuestion(GroupingID).AlternativeAnswers(k)
+                            SeriesColor2(k - 1) = System.Drawing.ColorTranslator.FromOle(RGB(KeypadQuestion(GroupingID).Color(k).R, KeypadQuestion(GroupingID).Color(k).G, KeypadQuestion(GroupingID).Color(k).B))
                         Next
                         .ItemsLegend = ValueLabelsString
                         .SeriesLegend = SeriesLegendText
@@ -2494,19 +2495,19 @@ Public Class VotingResults
                         .ShowLegend = True
                     End If
                     If .Style = Super2d3dGraphLibrary.STYLE2D3D.STYLEPie3D Or .Style = Super2d3dGraphLibrary.STYLE2D3D.STYLEStackedColumn3D Then
-                        ReDim SeriesColor(KeypadQuestion(Max).MaxKey - 1)
-                        If Not KeypadQuestion(Max).PlotAbsoluteValues Then
+                        ReDim SeriesColor(KeypadQuestion(QuestionID).MaxKey - 1)
+                        If Not KeypadQuestion(QuestionID).PlotAbsoluteValues Then
                             .ValuesFormat = "0%"
                         Else
                             .ValuesFormat = "0"
                         End If
-                        If KeypadQuestion(Max).HasCorrectAnswer And KeypadQuestion(Max).HideAnswer Then
-                            For i = 1 To KeypadQuestion(Max).MaxKey
+                        If KeypadQuestion(QuestionID).HasCorrectAnswer And KeypadQuestion(QuestionID).HideAnswer Then
+                            For i = 1 To KeypadQuestion(QuestionID).MaxKey
                                 SeriesColor(i - 1) = Drawing.Color.Red
                             Next
                         Else
-                            For i = 1 To KeypadQuestion(Max).MaxKey
-                                SeriesColor(i - 1) = System.Drawing.ColorTranslator.FromOle(RGB(CInt(KeypadQuestion(Max).Color(i).R), CInt(KeypadQuestion(Max).Color(i).G), CInt(KeypadQuestion(Max).Color(i).B)))
+                            For i = 1 To KeypadQuestion(QuestionID).MaxKey
+                                SeriesColor(i - 1) = System.Drawing.ColorTranslator.FromOle(RGB(KeypadQuestion(QuestionID).Color(i).R, KeypadQuestion(QuestionID).Color(i).G, KeypadQuestion(QuestionID).Color(i).B))
                             Next
                         End If
                         .SeriesColor = SeriesColor
@@ -2515,8 +2516,8 @@ Public Class VotingResults
                     .AutoRefresh = True
                     .RefreshChart()
                 End With
-                Graph = GraphPPTShape1.Image
-                GraphPPTShape1.Dispose()
+                Graph = ShapeGraph.Image
+                ShapeGraph.Dispose()
             Else
                 Graph = My.Resources.syntaxerror
             End If
