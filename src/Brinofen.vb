@@ -69,9 +69,9 @@ Public Class ExcelReport
             'CREATE HEADER FOR TABLE OF ANSWERS (summary includes this too)
             Sheet.Cells(1, 1).Value = "Results from Brinofen"
             Sheet.Cells(2, 1).Value = "Date:"
-            Sheet.Cells(2, 2).Value = Format(Now(), "D").ToString
+            Sheet.Cells(2, 2).Value = Format(Now(), "D")
             Sheet.Cells(3, 1).Value = "Time:"
-            Sheet.Cells(3, 2).Value = Format(Now(), "T").ToString
+            Sheet.Cells(3, 2).Value = Format(Now(), "T")
             Sheet.Cells(6, 1).Value = "Table of answers"
             Sheet.Cells(6, 3).Value = "Presentation:"
             For i = 0 To VotingObj.TotalQuestions - 1
@@ -227,8 +227,8 @@ Public Class ExcelReport
                 Dim i, k As Integer 'counter variables
                 Dim s As String 'help string for temporary storage
                 CSVWriter.WriteLine("Results from Brinofen")
-                CSVWriter.WriteLine("Date:" & vbTab & Format(Now(), "D").ToString)
-                CSVWriter.WriteLine("Time:" & vbTab & Format(Now(), "T").ToString)
+                CSVWriter.WriteLine("Date:" & vbTab & Format(Now(), "D"))
+                CSVWriter.WriteLine("Time:" & vbTab & Format(Now(), "T"))
                 CSVWriter.WriteLine("")
                 CSVWriter.WriteLine("")
                 s = "Table of answers" & vbTab & vbTab & "Presentation:" & vbTab

@@ -513,7 +513,6 @@ Public Class GraphDialog
     Private Sub RevealCorrectAnswerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RevealCorrectAnswerToolStripMenuItem.Click
 
         Dim i As Integer
-        Dim NewColor As Color
 
         Try
             If Question.HasCorrectAnswer Then
@@ -523,10 +522,8 @@ Public Class GraphDialog
                 If Super2d3dGraph.Style = Super2d3dGraphLibrary.STYLE2D3D.Pie2D Or Super2d3dGraph.Style = Super2d3dGraphLibrary.STYLE2D3D.Pie3D Then
                     Super2d3dGraph.SeriesColor(Question.CorrectAnswer - 1) = Color.Lime
                 Else
-                    NewColor = Nothing
-                    NewColor = Color.Lime
                     For i = 0 To Super2d3dGraph.ItemColors.Length - 1
-                        Super2d3dGraph.ItemColors(i)(Question.CorrectAnswer - 1) = NewColor
+                        Super2d3dGraph.ItemColors(i)(Question.CorrectAnswer - 1) = Color.Lime
                     Next
                 End If
 
@@ -557,7 +554,6 @@ Public Class GraphDialog
             GraphOptions.TopMost = True
             GraphOptions.ShowDialog()
             GraphOptions.Dispose()
-            GraphOptions = Nothing
         Catch
         End Try
     End Sub
@@ -593,14 +589,11 @@ Public Class GraphDialog
                 Case 1 '//Next slide
                     Addin.PowerPointApp.ActivePresentation.SlideShowWindow.Activate()
                     Addin.PowerPointApp.ActivePresentation.SlideShowWindow.View.Next()
-                    Exit Select
                 Case 2 '//Previous slide
                     Addin.PowerPointApp.ActivePresentation.SlideShowWindow.Activate()
-                    Exit Select
                 Case 3 '//End Presentation
                     Addin.PowerPointApp.ActivePresentation.SlideShowWindow.Activate()
                     Addin.PowerPointApp.ActivePresentation.SlideShowWindow.View.Exit()
-                    Exit Select
             End Select
         Catch
         End Try

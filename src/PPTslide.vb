@@ -540,7 +540,6 @@ Public Class PPTslide
             ITextString = "Used by Brinofen.Nu - DO NOT CHANGE!" & vbCr & ITextString 'VBCR used because ALT-RETURN generate a soft-return
             'in power point. When reading the code is has been assumed that the text is seperated by a either VBCR (chr13) or VBLF (chr10)
             'character...
-            EncryptionObj = Nothing
             Return ITextString 'Return string for dta-tag
         Catch
             ' Any exception, such as a Nothing question or answer, yields an empty string instead

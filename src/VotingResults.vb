@@ -639,7 +639,6 @@ Public Class VotingResults
                 If My.Settings.SafeMode Then SaveVotingCSV()
                 SortWinners(CurrentQuestion)
                 If KeypadQuestion(CurrentQuestion).AutoGenerateChart And NewDataToPlot Then
-                    GraphDialog = Nothing
                     GraphDialog = New GraphDialog(Addin, Me, True)
                     Dim GroupingID As Integer = -1
                     Dim Found As Boolean = False
@@ -776,7 +775,6 @@ Public Class VotingResults
                 KeypadQuestion(i).ChartType = 0
                 KeypadQuestion(i).PlotAbsoluteValues = True
                 KeypadQuestion(i).PlotByGroup = False
-                KeypadQuestion(i).PlotByGroup = False
                 KeypadQuestion(i).HideAnswer = False
                 KeypadQuestion(i).ShowWeighted = False
                 KeypadQuestion(i).PresentationName = ""
@@ -888,7 +886,6 @@ Public Class VotingResults
         Try
             Dim ResultsForm As New ResultsDialog(Me)
             ResultsForm.ShowDialog()
-            ResultsForm = Nothing
         Catch
         End Try
     End Sub
@@ -1444,9 +1441,9 @@ Public Class VotingResults
                                         If KeypadQuestion(CheckID).NA(i) > MaxValue Then MaxValue = KeypadQuestion(CheckID).NA(i)
                                     Next
                                     If k = 0 Then
-                                        TildeCode2Value = String.Format("{0:f" & CStr(8) & "}", (KeypadQuestion(CheckID).NA(n) / KeypadQuestion(CheckID).NR))
+                                        TildeCode2Value = String.Format("{0:f8}", (KeypadQuestion(CheckID).NA(n) / KeypadQuestion(CheckID).NR))
                                     Else
-                                        TildeCode2Value = String.Format("{0:f" & CStr(8) & "}", (KeypadQuestion(CheckID).NA(n) / MaxValue))
+                                        TildeCode2Value = String.Format("{0:f8}", (KeypadQuestion(CheckID).NA(n) / MaxValue))
                                     End If
                                 Else
                                     TildeCode2Value = 0
@@ -1469,18 +1466,18 @@ Public Class VotingResults
                                                 TempSum += TildeCodeArray(i - 1, Group - 1)
                                             Next
                                             If TempSum > 0 Then
-                                                TildeCode2Value = String.Format("{0:f" & CStr(8) & "}", (TildeCodeArray(n - 1, Group - 1) / TempSum))
+                                                TildeCode2Value = String.Format("{0:f8}", (TildeCodeArray(n - 1, Group - 1) / TempSum))
                                             Else
                                                 TildeCode2Value = 0
                                             End If
                                         ElseIf KeypadQuestion(GroupingOption).NA(Group) > 0 Then
-                                            TildeCode2Value = String.Format("{0:f" & CStr(8) & "}", (TildeCodeArray(n - 1, Group - 1) / KeypadQuestion(GroupingOption).NA(Group)))
+                                            TildeCode2Value = String.Format("{0:f8}", (TildeCodeArray(n - 1, Group - 1) / KeypadQuestion(GroupingOption).NA(Group)))
                                         Else
                                             TildeCode2Value = 0
                                         End If
                                     Else
                                         If MaxValue > 0 Then
-                                            TildeCode2Value = String.Format("{0:f" & CStr(8) & "}", (TildeCodeArray(n - 1, Group - 1) / MaxValue))
+                                            TildeCode2Value = String.Format("{0:f8}", (TildeCodeArray(n - 1, Group - 1) / MaxValue))
                                         Else
                                             TildeCode2Value = 0
                                         End If
@@ -1960,7 +1957,6 @@ Public Class VotingResults
         Try
             Dim KeypadDialog As New KeypadSimulatorDialog(Me)
             KeypadDialog.ShowDialog()
-            KeypadDialog = Nothing
         Catch
         End Try
     End Sub
