@@ -37,7 +37,7 @@ Public Class GraphDialog
         Dim SerieCaptionsPercent(0) As ArrayList
         Dim SerieLegend() As String
         Dim SerieColors() As Color
-        Dim r As Integer
+        Dim LineLength As Integer
 
         Try
             Question = VotingResults.KeypadQuestion(QuestionID)
@@ -169,7 +169,7 @@ Public Class GraphDialog
                 End If
                 ' This is the characters per label line, shared across the keys. For example, 4
                 ' keys give 25 characters and 3 keys give 33.
-                r = Math.Round(100 / (Question.MaxKey - Question.MinKey + 1), 0)
+                LineLength = Math.Round(100 / (Question.MaxKey - Question.MinKey + 1), 0)
 
                 ' Pies have no axes, so the scale is set only for bars, columns and cylinders.
                 If Not (Super2d3dGraph.Style = Super2d3dGraphLibrary.STYLE2D3D.Pie2D Or Super2d3dGraph.Style = Super2d3dGraphLibrary.STYLE2D3D.Pie3D) Then
@@ -227,18 +227,18 @@ Public Class GraphDialog
                                 SerieValues(SerieNumber).Add(Results(i - 1, j - 1) / TotalVoters)
                                 SerieCaptions(SerieNumber).Add(0)
                                 SerieCaptionsPercent(SerieNumber).Add(String.Format("{0:0%}", Results(i - 1, j - 1) / TotalVoters))
-                                Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), r)
+                                Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), LineLength)
                             Else
                                 SerieValues(SerieNumber).Add(0)
                                 SerieCaptions(SerieNumber).Add(0)
                                 SerieCaptionsPercent(SerieNumber).Add("N/A")
-                                Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), r)
+                                Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), LineLength)
                             End If
                         Else
                             SerieValues(SerieNumber).Add(Results(i - 1, j - 1))
                             SerieCaptions(SerieNumber).Add(0)
                             SerieCaptionsPercent(SerieNumber).Add(String.Format("{0:0}", Results(i - 1, j - 1)))
-                            Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), r)
+                            Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), LineLength)
                         End If
                         ' While the answer is hidden, every bar is red so no colour gives the
                         ' answer away.
@@ -268,24 +268,24 @@ Public Class GraphDialog
                                         SerieValues(SerieNumber).Add(Results(i - 1, j - 1) / Results(Question.MaxKey, j - 1))
                                         SerieCaptions(SerieNumber).Add(0)
                                         SerieCaptionsPercent(SerieNumber).Add(String.Format("{0:0%}", Results(i - 1, j - 1) / Results(Question.MaxKey, j - 1)))
-                                        Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), r)
+                                        Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), LineLength)
                                     Else
                                         SerieValues(SerieNumber).Add(0)
                                         SerieCaptions(SerieNumber).Add(0)
                                         SerieCaptionsPercent(SerieNumber).Add("N/A")
-                                        Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), r)
+                                        Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), LineLength)
                                     End If
                                 Else
                                     SerieValues(SerieNumber).Add(0)
                                     SerieCaptions(SerieNumber).Add(0)
                                     SerieCaptionsPercent(SerieNumber).Add("N/A")
-                                    Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), r)
+                                    Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), LineLength)
                                 End If
                             Else
                                 SerieValues(SerieNumber).Add(Results(i - 1, j - 1))
                                 SerieCaptions(SerieNumber).Add(0)
                                 SerieCaptionsPercent(SerieNumber).Add(String.Format("{0:0}", Results(i - 1, j - 1)))
-                                Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), r)
+                                Titles(i - Question.MinKey) = WrapText(Question.AlternativeAnswers(i), LineLength)
                             End If
                             ' Each bar takes its breakdown group's colour. Once the answer may be
                             ' shown, bars of the correct key take the question's own colour

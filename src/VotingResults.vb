@@ -2152,7 +2152,7 @@ Public Class VotingResults
     Public Function Graph(ByVal TildeCode As String, ByVal Height As Single, ByVal Width As Single) As Image
         Dim i As Integer
         Dim j As Integer
-        Dim n As Integer
+        Dim LineLength As Integer
         Dim QuestionID As Integer = -99
         Dim GroupingID As Integer = -99
         Dim TildeCodeArray(,) As Integer
@@ -2345,7 +2345,7 @@ Public Class VotingResults
 
                     ' Label wrap width in characters: 100 split over the answers, so 4 answers
                     ' give 25 and 3 give 33.
-                    n = CInt(Round(100 / (KeypadQuestion(QuestionID).MaxKey - KeypadQuestion(QuestionID).MinKey + 1), 0))
+                    LineLength = CInt(Round(100 / (KeypadQuestion(QuestionID).MaxKey - KeypadQuestion(QuestionID).MinKey + 1), 0))
                     If .Style <> Super2d3dGraphLibrary.STYLE2D3D.STYLEPie3D And .Style <> Super2d3dGraphLibrary.STYLE2D3D.STYLEStackedColumn3D Then
                         .YAxisScaleMode = Super2d3dGraphLibrary.SCALEMODE.SCALEMODEMINMAX
                         .YAxisScaleMinimum = 0
@@ -2397,18 +2397,18 @@ Public Class VotingResults
                                     SerieValues(SerieNumber).Add(TildeCodeArray(i - 1, k - 1) / SumAnswer)
                                     ValueLabelsTemp(SerieNumber).Add(0)
                                     ValueLabels(SerieNumber).Add(String.Format("{0:0%}", TildeCodeArray(i - 1, k - 1) / SumAnswer))
-                                    ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
+                                    ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), LineLength)
                                 Else
                                     SerieValues(SerieNumber).Add(0)
                                     ValueLabelsTemp(SerieNumber).Add(0)
                                     ValueLabels(SerieNumber).Add("N/A")
-                                    ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
+                                    ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), LineLength)
                                 End If
                             Else
                                 SerieValues(SerieNumber).Add(TildeCodeArray(i - 1, k - 1))
                                 ValueLabelsTemp(SerieNumber).Add(0)
                                 ValueLabels(SerieNumber).Add(String.Format("{0:0}", TildeCodeArray(i - 1, k - 1)))
-                                ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
+                                ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), LineLength)
                             End If
                             ' With HideAnswer every bar is red, so the correct answer cannot be
                             ' spotted.
@@ -2437,24 +2437,24 @@ Public Class VotingResults
                                             SerieValues(SerieNumber).Add(TildeCodeArray(i - 1, k - 1) / TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, k - 1))
                                             ValueLabelsTemp(SerieNumber).Add(0)
                                             ValueLabels(SerieNumber).Add(String.Format("{0:0%}", TildeCodeArray(i - 1, k - 1) / TildeCodeArray(KeypadQuestion(QuestionID).MaxKey, k - 1)))
-                                            ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
+                                            ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), LineLength)
                                         Else
                                             SerieValues(SerieNumber).Add(0)
                                             ValueLabelsTemp(SerieNumber).Add(0)
                                             ValueLabels(SerieNumber).Add("N/A")
-                                            ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
+                                            ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), LineLength)
                                         End If
                                     Else
                                         SerieValues(SerieNumber).Add(0)
                                         ValueLabelsTemp(SerieNumber).Add(0)
                                         ValueLabels(SerieNumber).Add("N/A")
-                                        ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
+                                        ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), LineLength)
                                     End If
                                 Else
                                     SerieValues(SerieNumber).Add(TildeCodeArray(i - 1, k - 1))
                                     ValueLabelsTemp(SerieNumber).Add(0)
                                     ValueLabels(SerieNumber).Add(String.Format("{0:0}", TildeCodeArray(i - 1, k - 1)))
-                                    ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), n)
+                                    ValueLabelsString(i - KeypadQuestion(QuestionID).MinKey) = WrapText(KeypadQuestion(QuestionID).AlternativeAnswers(i), LineLength)
                                 End If
                                 ' Grouped bars take their group's colour. Only the correct answer
                                 ' keeps its own colour, and only when HideAnswer is off.
